@@ -109,13 +109,15 @@ Partial Class frmRouteEdit
         '
         'cboDefaultDriver
         '
-        Me.cboDefaultDriver.DataSource = Me.DsDrivers_frmRouteEdit1
-        Me.cboDefaultDriver.DisplayMember = "DRIVER.LastName"
+        ' Bound to the DRIVER table itself: Mono's list controls do not follow a "DRIVER.LastName"
+        ' member path from the DataSet.
+        Me.cboDefaultDriver.DataSource = Me.DsDrivers_frmRouteEdit1.Tables("DRIVER")
+        Me.cboDefaultDriver.DisplayMember = "LastName"
         Me.cboDefaultDriver.Location = New System.Drawing.Point(128, 80)
         Me.cboDefaultDriver.Name = "cboDefaultDriver"
         Me.cboDefaultDriver.Size = New System.Drawing.Size(152, 21)
         Me.cboDefaultDriver.TabIndex = 5
-        Me.cboDefaultDriver.ValueMember = "DRIVER.DriverID"
+        Me.cboDefaultDriver.ValueMember = "DriverID"
         '
         'DsDrivers_frmRouteEdit1
         '

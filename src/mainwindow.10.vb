@@ -444,10 +444,9 @@ Partial Public Class mainwindow
                     Else
                         txtDefaultRouteID.Text = rowCustomer("DefaultRouteID")
                     End If
+                    btnCustomerDetails.Enabled = True
                     ' The first matching row wins.
                     Exit For
-                Else
-                    btnCustomerDetails.Enabled = True
                 End If
             Catch ex As Exception
                 MsgBox("GetCustomerDetails() Removed CustomerSyncID update from updateloop because it is not in the view Catch 22-telveria")

@@ -127,8 +127,9 @@ Partial Public Class mainwindow
         FrmSetDspchDte.Show()
         ' Show is non-modal and returns at once, so attaching the handler afterwards still catches
         ' the close; dteRoutesDate changes only when the dialog closes, not when this method
-        ' returns.
-        AddHandler FrmSetDspchDte.Closed, AddressOf hfrmSetDispatchDate_Closed
+        ' returns. Closing rather than Closed: under Mono an MDI child is disposed, and its
+        ' controls gone, before Closed is raised.
+        AddHandler FrmSetDspchDte.Closing, AddressOf hfrmSetDispatchDate_Closed
     End Sub
 
 
@@ -422,8 +423,9 @@ Partial Public Class mainwindow
 
     Public Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
 
-        ' Hiding the list this way leaves blnWindowOpen as it is; the double-click path clears it.
+        ' Like the double-click path, this clears the blnWindowOpen that ShowCustomerList set.
         pnlCustomerList.Visible = False
+        blnWindowOpen = False
 
     End Sub
 

@@ -393,11 +393,12 @@ Partial Public Class mainwindow
         blnWindowOpen = True
 
         Dim frmEditRoute As New ObsaRex.frmRouteEdit
-        frmEditRoute.MdiParent = Me.ParentForm
+        frmEditRoute.MdiParent = Me
         ' The first two characters of the source window's title are taken as the route ID. A title
         ' shorter than two characters throws.
         frmEditRoute.txtInput.Text = frmSourceRoute.Text.Substring(0, 2)
         frmEditRoute.Show()
+        AddHandler frmEditRoute.Closed, AddressOf hfrmOneTimePickup_Closed
 
     End Sub
 

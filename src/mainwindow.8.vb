@@ -570,7 +570,8 @@ Partial Public Class mainwindow
         AddHandler NewMDIChild.Closed, AddressOf hfrmOneTimePickup_Closed
     End Sub
     ''' <summary>
-    ''' Shared by every pickup window opened here. Closing any one of them clears blnWindowOpen.
+    ''' Shared by every pickup window opened here and by ShowRoute's route window. Closing any one
+    ''' of them clears blnWindowOpen.
     ''' </summary>
     Sub hfrmOneTimePickup_Closed(ByVal sender As Object, ByVal e As System.EventArgs)
         blnWindowOpen = False

@@ -19,7 +19,7 @@ Partial Public Class mainwindow
         strSQLread &= "SET CDPDefaultRouteID = ?, "
         strSQLread &= "CDPPreviousRouteID = ?, "
         strSQLread &= "CDPStation = ?, "
-        strSQLread &= "CDPChecked = 0"
+        strSQLread &= "CDPChecked = 0 "
         strSQLread &= "WHERE CurrentDayPickupID = ?"
 
         ' move to source list and transfer to destination 
@@ -423,7 +423,7 @@ Partial Public Class mainwindow
         ' Each ShowCustomer call creates a new frmCustomer and attaches the Closed handler to it.
         AddHandler frmCustomer1.Closed, AddressOf hfrmCustomer_Closed
         ' The customer form opens inside the same MDI container as this form.
-        frmCustomer1.MdiParent = Me.ParentForm
+        frmCustomer1.MdiParent = Me
 
         ' Customer ID sits between the first "-" and the first "_" of the name. InStr is 1-based
         ' and Substring is 0-based, so no -1 is needed on the start. Example: "btn-AB12_77" gives

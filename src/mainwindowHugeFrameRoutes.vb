@@ -40,7 +40,7 @@ Partial Public Class mainwindow
 
     ' when a field is exited
     Public Sub txtNote_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
-        blnWindowOpen = True
+        blnWindowOpen = False
         Dim Message, Title As String
         Dim Style As MsgBoxStyle
         Dim Result As MsgBoxResult
@@ -133,7 +133,7 @@ Partial Public Class mainwindow
         Dim Style As MsgBoxStyle
         Dim Result As MsgBoxResult
         Dim Response As Integer
-        If blnCommentTextChanged = True And blnDriverMessageSaved = False Then
+        If blnDriverMessageTextChanged = True And blnDriverMessageSaved = False Then
             Message = "You made a change to the driver message." + Chr(10) + "Do you want to save it?"   ' Set prompt.
             Style = vbYesNo
             Title = "Comment Change"   ' Set title.
@@ -292,6 +292,8 @@ Partial Public Class mainwindow
 
     Public Sub hfrmRoute_txtDriverMessage_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
         blnWindowOpen = True
+        ' Kept so that Leave can put the message back when a change is not saved.
+        strCommentOriginal = sender.text
         sender.backcolor = SystemColors.Window
     End Sub
 

@@ -16,14 +16,32 @@ Namespace UnitTest
             OdbcConnection1.ConnectionString = constring
             OdbcConnection1.ConnectionTimeout = 1
             OdbcConnection1.Open()
+            TestData.Reset()
         End Sub
 
         <Test()> Public Sub TestBeginOperations()
+            ShowMainWindow(mw)
             mw.BeginOperations()
+            mainwindow.aTimer.Enabled = False
 
             ' The customer list is Shared on mainwindow, so this checks what BeginOperations
             ' loaded for every window.
             Assert.IsTrue(mainwindow.dstGetCustomerList.Tables(0).Rows.Count > 0)
+            Assert.AreEqual(3, mainwindow.dstGetCustomerList.Tables(0).Rows.Count)
+            Assert.AreEqual(mw.LoadConnStringFromIni, mainwindow.strLocalConnection)
+            ' With no day in CurrentDayRoutes nothing opens and Default Routes is the way in.
+            Assert.AreEqual(0, mw.MdiChildren.Length)
+            Assert.IsTrue(mw.mnuDefaultRoutes.Enabled)
+        End Sub
+
+        <Test()> Public Sub TestMissingIniFile()
+            Dim strWorkingDirectory As String = IO.Directory.GetCurrentDirectory()
+            IO.Directory.SetCurrentDirectory(IO.Path.GetTempPath())
+            Try
+                Assert.Throws(Of IO.FileNotFoundException)(Sub() mw.LoadConnStringFromIni())
+            Finally
+                IO.Directory.SetCurrentDirectory(strWorkingDirectory)
+            End Try
         End Sub
     End Class
 End Namespace
