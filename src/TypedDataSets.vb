@@ -41,15 +41,14 @@ Public Class dsRoutesAndDrivers
     ''' Adds a table of String columns whose first column is the primary key, so that
     ''' Rows.Find works whether or not the adapter brings a key of its own.
     ''' </summary>
-    Friend Shared Function AddStringTable(ByVal dstTarget As DataSet, ByVal strTableName As String, ByVal ParamArray arrColumnNames() As String) As DataTable
+    Friend Shared Sub AddStringTable(ByVal dstTarget As DataSet, ByVal strTableName As String, ByVal ParamArray arrColumnNames() As String)
         Dim tblNew As DataTable = dstTarget.Tables.Add(strTableName)
         Dim strColumnName As String
         For Each strColumnName In arrColumnNames
             tblNew.Columns.Add(strColumnName, GetType(String))
         Next
         tblNew.PrimaryKey = New DataColumn() {tblNew.Columns(0)}
-        Return tblNew
-    End Function
+    End Sub
 End Class
 
 ''' <summary>

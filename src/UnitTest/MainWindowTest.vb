@@ -19,6 +19,10 @@ Namespace UnitTest
             TestData.Reset()
         End Sub
 
+        <TearDown()> Public Sub Done()
+            OdbcConnection1.Close()
+        End Sub
+
         <Test()> Public Sub TestBeginOperations()
             ShowMainWindow(mw)
             mw.BeginOperations()
@@ -29,6 +33,8 @@ Namespace UnitTest
             Assert.IsTrue(mainwindow.dstGetCustomerList.Tables(0).Rows.Count > 0)
             Assert.AreEqual(3, mainwindow.dstGetCustomerList.Tables(0).Rows.Count)
             Assert.AreEqual(mw.LoadConnStringFromIni, mainwindow.strLocalConnection)
+            ' p_refresh_syncids ran: the customers put in without a sync ID have one.
+            Assert.AreEqual(0, Scalar("select count(*) from CUSTOMER where CustomerSyncID is null"))
             ' With no day in CurrentDayRoutes nothing opens and Default Routes is the way in.
             Assert.AreEqual(0, mw.MdiChildren.Length)
             Assert.IsTrue(mw.mnuDefaultRoutes.Enabled)

@@ -95,10 +95,25 @@ Namespace UnitTest
         Public Function Shown(ByVal frmRouteWindow As frmRoute) As String
             Dim strShown As String = ""
             For Each pnlPickup As Control In frmRouteWindow.pnlContainer.Controls
-                strShown &= pnlPickup.Controls(1).Text & ";"
+                strShown &= PickupControl(frmRouteWindow, frmRouteWindow.pnlContainer.Controls.IndexOf(pnlPickup), "btnCust").Text & ";"
             Next
             Return strShown
         End Function
+
+        ''' <summary>A control of a pickup row of a route window, by the start of its name.</summary>
+        Public Function PickupControl(ByVal frmRouteWindow As frmRoute, ByVal intRow As Integer, ByVal strPrefix As String) As Control
+            For Each ctlRow As Control In frmRouteWindow.pnlContainer.Controls(intRow).Controls
+                If ctlRow.Name.StartsWith(strPrefix) Then Return ctlRow
+            Next
+            Return Nothing
+        End Function
+
+        ''' <summary>Raises a handler that the program attaches with Handles to a Private method.</summary>
+        Public Sub Raise(ByVal objOwner As Object, ByVal strHandler As String, ByVal ParamArray arrArguments() As Object)
+            objOwner.GetType().GetMethod(strHandler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(objOwner, arrArguments)
+        End Sub
+
+        Public ReadOnly Enter As New KeyEventArgs(Keys.Enter)
 
         ''' <summary>
         ''' Answers the next message boxes in turn with arrAnswers, from another thread, so that no

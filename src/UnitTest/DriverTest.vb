@@ -1,0 +1,57 @@
+Imports NUnit.Framework
+
+Namespace UnitTest
+    ''' <summary>Add Driver and Delete Driver(s).</summary>
+    <TestFixture()> Public Class DriverTest
+
+        Private mw As mainwindow
+
+        <SetUp()> Public Sub Init()
+            TestData.Reset()
+            mw = StartMainWindow()
+        End Sub
+
+        <Test()> Public Sub TestAddDriver()
+            mw.mnuAddDriver.PerformClick()
+            Dim frmDriver As frmAddDriver = Child(Of frmAddDriver)(mw)
+            Assert.AreEqual(45, frmDriver.Top)
+            frmDriver.txtDriverID.Text = "D3"
+            frmDriver.txtLastName.Text = "Brown"
+            frmDriver.txtFirstName.Text = "Cy"
+            frmDriver.btnAddDriver.PerformClick()
+            Assert.AreEqual("Brown|Cy|" & mainwindow.strHostname & "-Drv-" & mainwindow.intDriverSyncNumber, Join(Query("select LastName, FirstName, DriverSyncID from DRIVER where DriverID = 'D3'").Rows(0).ItemArray.Select(Function(o) o.ToString()).ToArray(), "|"))
+            Assert.IsNull(Child(Of frmAddDriver)(mw))
+            ' The new driver is one that Delete Driver(s) can delete.
+            mw.mnuDeleteDrivers.PerformClick()
+            Assert.AreEqual(3, Child(Of frmDeleteDrivers)(mw).clstDrivers.Items.Count)
+        End Sub
+
+        <Test()> Public Sub TestAddDriverRefused()
+            ' No last name, then an ID in use: each is refused with a message.
+            mw.mnuAddDriver.PerformClick()
+            Dim frmDriver As frmAddDriver = Child(Of frmAddDriver)(mw)
+            frmDriver.txtDriverID.Text = "D3"
+            Dim fnCaptions As Func(Of String) = AnswerMessageBoxes(DialogResult.OK)
+            Assert.IsFalse(frmDriver.AddDriver())
+            Assert.AreEqual("Add Driver|", fnCaptions())
+            frmDriver.txtDriverID.Text = "D1"
+            frmDriver.txtLastName.Text = "Brown"
+            fnCaptions = AnswerMessageBoxes(DialogResult.OK)
+            Assert.IsFalse(frmDriver.AddDriver())
+            Assert.AreEqual("Add Driver|", fnCaptions())
+            Assert.AreEqual("Smith", Scalar("select LastName from DRIVER where DriverID = 'D1'"))
+            Assert.AreEqual(2, Scalar("select count(*) from DRIVER"))
+        End Sub
+
+        <Test()> Public Sub TestDeleteDrivers()
+            mw.mnuDeleteDrivers.PerformClick()
+            Dim frmDelete As frmDeleteDrivers = Child(Of frmDeleteDrivers)(mw)
+            Assert.AreEqual("Jones", frmDelete.clstDrivers.GetItemText(frmDelete.clstDrivers.Items(0)))
+            frmDelete.clstDrivers.SetItemChecked(0, True)
+            frmDelete.btnDeleteDrivers.PerformClick()
+            Assert.AreEqual("D1", Scalar("select string_agg(DriverID, ',') from DRIVER"))
+            Assert.IsNull(Child(Of frmDeleteDrivers)(mw))
+        End Sub
+
+    End Class
+End Namespace
