@@ -25,7 +25,7 @@ Namespace UnitTest
         End Sub
 
         Private Function DriverCombo(ByVal frmRoutes As frmDefaultRoutes, ByVal strRouteID As String) As ComboBox
-            Return CType(frmRoutes.pnlRoutes.Controls("cboDriver_" & Scalar("select CurrentDayRouteID from CurrentDayRoutes where CDRRouteID = '" & strRouteID & "'")), ComboBox)
+            Return CType(frmRoutes.pnlRoutes.Controls("cboDriver_" & Scalar("select CurrentDayRouteID from CurrentDayRoutes where CDRRouteID = ?", strRouteID)), ComboBox)
         End Function
 
         <Test()> Public Sub TestDefaultRoutes()
@@ -94,7 +94,7 @@ Namespace UnitTest
             Child(Of frmRoute)(mw, "02").Left = 400
             Child(Of frmRoute)(mw, "02").Top = 120
             mw.mnuSaveWindowPositions.PerformClick()
-            Assert.AreEqual("400|120|335|230", Join(Query("select LeftInt, TopInt, WidthInt, HeightInt from ScreenPositions where Route = '02'").Rows(0).ItemArray.Select(Function(o) o.ToString()).ToArray(), "|"))
+            Assert.AreEqual("400|120|335|230", FirstRow("select LeftInt, TopInt, WidthInt, HeightInt from ScreenPositions where Route = '02'"))
             Assert.AreEqual(400, Child(Of frmRoute)(StartMainWindow(), "02").Left)
         End Sub
 
@@ -114,7 +114,7 @@ Namespace UnitTest
             Dim fnCaptions As Func(Of String) = AnswerMessageBoxes(DialogResult.Yes, DialogResult.OK)
             mw.mnuEndOfDay.PerformClick()
             Assert.AreEqual("End of Day|", fnCaptions().Substring(0, 11))
-            Assert.AreEqual("01|ACME|DP", Join(Query("select PADefaultRouteID, PACustomerID, PAComment from PickupArchive").Rows(0).ItemArray.Select(Function(o) o.ToString()).ToArray(), "|"))
+            Assert.AreEqual("01|ACME|DP", FirstRow("select PADefaultRouteID, PACustomerID, PAComment from PickupArchive"))
             Assert.AreEqual(1, Scalar("select count(*) from PickupArchive"))
             Assert.AreEqual(2, Scalar("select count(*) from RouteArchive where RADate = current_date"))
             Assert.AreEqual(0, Scalar("select count(*) from CurrentDayPickups"))

@@ -65,7 +65,7 @@ Namespace UnitTest
             LookUp("ACME")
             mw.txtComment.Text = "rush"
             mw.txtComment_KeyDown(mw.txtComment, Enter)
-            Assert.AreEqual("01|Acme Corp|" & mainwindow.strHostname & "|0", Join(Query("select CDPDefaultRouteID, CDPCustomerName, CDPStation, CDPChecked from CurrentDayPickups where CDPComment = 'rush' and CDPPickupDate = current_date").Rows(0).ItemArray.Select(Function(o) o.ToString()).ToArray(), "|"))
+            Assert.AreEqual("01|Acme Corp|" & mainwindow.strHostname & "|0", FirstRow("select CDPDefaultRouteID, CDPCustomerName, CDPStation, CDPChecked from CurrentDayPickups where CDPComment = 'rush' and CDPPickupDate = current_date"))
             Assert.AreEqual("Acme Corp;Acme Corp;", Shown(Child(Of frmRoute)(mw, "01")))
             Assert.AreEqual("", mw.txtCustomerID.Text)
         End Sub
@@ -79,7 +79,7 @@ Namespace UnitTest
             frmNew.txtCity.Text = "Capital City"
             frmNew.txtDefaultRouteID.Text = "02"
             frmNew.btnSaveAndClose.PerformClick()
-            Assert.AreEqual("Gamma Inc|Capital City|02|" & mainwindow.strHostname & "-Cust-" & mainwindow.intCustomerSyncNumber, Join(Query("select CustomerName, City, DefaultRouteID, CustomerSyncID from CUSTOMER where CustomerID = 'GAMMA'").Rows(0).ItemArray.Select(Function(o) o.ToString()).ToArray(), "|"))
+            Assert.AreEqual("Gamma Inc|Capital City|02|" & mainwindow.strHostname & "-Cust-" & mainwindow.intCustomerSyncNumber, FirstRow("select CustomerName, City, DefaultRouteID, CustomerSyncID from CUSTOMER where CustomerID = 'GAMMA'"))
             ' Closing the form reloads the list that the Customer ID box looks in.
             Assert.IsNull(Child(Of frmCustomer)(mw))
             LookUp("GAMMA")
@@ -94,7 +94,7 @@ Namespace UnitTest
             mw.txtCustID.Text = "BETA2"
             mw.txtPhone.Text = "555-0100"
             mw.btnSaveCustomerInfo.PerformClick()
-            Assert.AreEqual("Beta Ltd|555-0100|Shelbyville|02", Join(Query("select CustomerName, Phone, City, DefaultRouteID from CUSTOMER where CustomerID = 'BETA2'").Rows(0).ItemArray.Select(Function(o) o.ToString()).ToArray(), "|"))
+            Assert.AreEqual("Beta Ltd|555-0100|Shelbyville|02", FirstRow("select CustomerName, Phone, City, DefaultRouteID from CUSTOMER where CustomerID = 'BETA2'"))
             Assert.IsFalse(mw.pnlCustomerDetails.Visible)
             Assert.AreEqual("", mw.txtCustomerID.Text)
         End Sub

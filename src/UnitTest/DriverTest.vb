@@ -19,7 +19,7 @@ Namespace UnitTest
             frmDriver.txtLastName.Text = "Brown"
             frmDriver.txtFirstName.Text = "Cy"
             frmDriver.btnAddDriver.PerformClick()
-            Assert.AreEqual("Brown|Cy|" & mainwindow.strHostname & "-Drv-" & mainwindow.intDriverSyncNumber, Join(Query("select LastName, FirstName, DriverSyncID from DRIVER where DriverID = 'D3'").Rows(0).ItemArray.Select(Function(o) o.ToString()).ToArray(), "|"))
+            Assert.AreEqual("Brown|Cy|" & mainwindow.strHostname & "-Drv-" & mainwindow.intDriverSyncNumber, FirstRow("select LastName, FirstName, DriverSyncID from DRIVER where DriverID = 'D3'"))
             Assert.IsNull(Child(Of frmAddDriver)(mw))
             ' The new driver is one that Delete Driver(s) can delete.
             mw.mnuDeleteDrivers.PerformClick()

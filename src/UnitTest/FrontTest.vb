@@ -39,7 +39,7 @@ Namespace UnitTest
             ' Execute with arguments: an empty CustomerID keeps the customer's ID.
             Dim intTableID As Integer = CInt(Scalar("select CustomerTableID from CUSTOMER where CustomerID = 'ZED'"))
             Run("Execute p_update_customer ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?", 0, intTableID, "", "Zed Corp", "01", "", "1 Main St", "", "Ogdenville", "OR", "555", "17:00", "Zoe", "side door")
-            Assert.AreEqual("ZED|Zed Corp|01|1 Main St|OR|17:00|Zoe|side door", Join(Query("select CustomerID, CustomerName, DefaultRouteID, Address1, State, ClosingTime, Contact, Comment from CUSTOMER where CustomerTableID = " & intTableID).Rows(0).ItemArray.Select(Function(o) o.ToString()).ToArray(), "|"))
+            Assert.AreEqual("ZED|Zed Corp|01|1 Main St|OR|17:00|Zoe|side door", FirstRow("select CustomerID, CustomerName, DefaultRouteID, Address1, State, ClosingTime, Contact, Comment from CUSTOMER where CustomerTableID = ?", intTableID))
 
             ' A lone procedure name; the day's deleted pickups stay out of the archive.
             Execute("insert into CurrentDayRoutes (CDRRouteID, CDRRouteName, CDRDate) values ('01', 'Downtown', current_date)",

@@ -11,7 +11,7 @@ Namespace UnitTest
         End Sub
 
         Private Function Saved(ByVal strCustomerID As String) As String
-            Return Join(Query("select CustomerName, DefaultRouteID, RouteName, DriverName, Comment, PickupDate, Monday, Friday from Pickup where CustomerID = '" & strCustomerID & "'").Rows(0).ItemArray.Select(Function(o) o.ToString()).ToArray(), "|")
+            Return FirstRow("select CustomerName, DefaultRouteID, RouteName, DriverName, Comment, PickupDate, Monday, Friday from Pickup where CustomerID = ?", strCustomerID)
         End Function
 
         <Test()> Public Sub TestAddOneTimePickup()

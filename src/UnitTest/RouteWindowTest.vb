@@ -20,7 +20,7 @@ Namespace UnitTest
         End Function
 
         Private Function Pickup(ByVal strColumns As String) As String
-            Return Join(Query("select " & strColumns & " from CurrentDayPickups where CDPCustomerID = 'ACME'").Rows(0).ItemArray.Select(Function(o) o.ToString()).ToArray(), "|")
+            Return FirstRow("select " & strColumns & " from CurrentDayPickups where CDPCustomerID = 'ACME'")
         End Function
 
         <Test()> Public Sub TestDispatched()
@@ -104,7 +104,7 @@ Namespace UnitTest
             mw.hfrmRoute_txtDriverMessage_KeyDown(txtDriverMessage, New KeyEventArgs(Keys.P))
             mw.hfrmRoute_txtDriverMessage_KeyDown(txtDriverMessage, Enter)
             Dim strRoute As String = "Fuel up|" & mainwindow.strHostname & "|0"
-            Assert.AreEqual(strRoute, Join(Query("select CDRDriverMessage, CDRStation, CDRChecked from CurrentDayRoutes where CDRRouteID = '01'").Rows(0).ItemArray.Select(Function(o) o.ToString()).ToArray(), "|"))
+            Assert.AreEqual(strRoute, FirstRow("select CDRDriverMessage, CDRStation, CDRChecked from CurrentDayRoutes where CDRRouteID = '01'"))
 
             ' Leaving after a change asks: No puts the message back, Yes saves it.
             mw.hfrmRoute_txtDriverMessage_Enter(txtDriverMessage, EventArgs.Empty)
@@ -145,7 +145,7 @@ Namespace UnitTest
             frmEdit.txtDriverMessage.Text = "Gate code 42"
             frmEdit.cboDefaultDriver.SelectedValue = "D1"
             frmEdit.btnSave.PerformClick()
-            Assert.AreEqual("Uptown|D1|Gate code 42", Join(Query("select RouteName, DefaultDriverID, DriverMessage from ROUTE2 where RouteID = '02'").Rows(0).ItemArray.Select(Function(o) o.ToString()).ToArray(), "|"))
+            Assert.AreEqual("Uptown|D1|Gate code 42", FirstRow("select RouteName, DefaultDriverID, DriverMessage from ROUTE2 where RouteID = '02'"))
             Assert.IsNull(Child(Of frmRouteEdit)(mw))
             Assert.IsFalse(mainwindow.blnWindowOpen)
         End Sub

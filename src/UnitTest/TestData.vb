@@ -40,16 +40,24 @@ Namespace UnitTest
             End Using
         End Sub
 
-        Public Function Query(ByVal strSql As String) As DataTable
+        Public Function Query(ByVal strSql As String, ByVal ParamArray arrParameters() As Object) As DataTable
             Dim tblResult As New DataTable
             Using dadTest As New OdbcDataAdapter(strSql, strConnection)
+                For Each objParameter As Object In arrParameters
+                    dadTest.SelectCommand.Parameters.AddWithValue("p", objParameter)
+                Next
                 dadTest.Fill(tblResult)
             End Using
             Return tblResult
         End Function
 
-        Public Function Scalar(ByVal strSql As String) As Object
-            Return Query(strSql).Rows(0)(0)
+        Public Function Scalar(ByVal strSql As String, ByVal ParamArray arrParameters() As Object) As Object
+            Return Query(strSql, arrParameters).Rows(0)(0)
+        End Function
+
+        ''' <summary>The first row of a query, its values joined by "|".</summary>
+        Public Function FirstRow(ByVal strSql As String, ByVal ParamArray arrParameters() As Object) As String
+            Return Join(Query(strSql, arrParameters).Rows(0).ItemArray.Select(Function(o) o.ToString()).ToArray(), "|")
         End Function
 
         ''' <summary>
