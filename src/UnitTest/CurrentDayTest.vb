@@ -38,9 +38,8 @@ Namespace UnitTest
 
             DriverCombo(frmRoutes, "01").SelectedValue = "D2"
             frmRoutes.btnSetRoutes.PerformClick()
-            Dim tblRoutes As DataTable = Query("select CDRRouteID, CDRDefaultDriverID, CDRDriverLastName, CDRStation, CDRChecked from CurrentDayRoutes order by CDRRouteID")
-            Assert.AreEqual("D2|Jones|" & mainwindow.strHostname & "|0", Join(tblRoutes.Rows(0).ItemArray.Skip(1).Select(Function(o) o.ToString()).ToArray(), "|"))
-            Assert.AreEqual("D2|Jones|" & mainwindow.strHostname & "|1", Join(tblRoutes.Rows(1).ItemArray.Skip(1).Select(Function(o) o.ToString()).ToArray(), "|"))
+            Assert.AreEqual("D2|Jones|" & mainwindow.strHostname & "|0", FirstRow("select CDRDefaultDriverID, CDRDriverLastName, CDRStation, CDRChecked from CurrentDayRoutes where CDRRouteID = '01'"))
+            Assert.AreEqual("D2|Jones|" & mainwindow.strHostname & "|1", FirstRow("select CDRDefaultDriverID, CDRDriverLastName, CDRStation, CDRChecked from CurrentDayRoutes where CDRRouteID = '02'"))
             Assert.AreEqual(New Object() {"01", Nothing}, frmRoutes.arrUpdatedRouteIDs)
             Assert.IsNull(Child(Of frmDefaultRoutes)(mw))
             Assert.IsFalse(mainwindow.blnWindowOpen)
@@ -77,9 +76,7 @@ Namespace UnitTest
 
         <Test()> Public Sub TestCurrentDayLoaded()
             StartDay()
-            ShowMainWindow(mw)
-            mw.BeginOperations()
-            mainwindow.aTimer.Enabled = False
+            StartMainWindow(mw)
             Assert.IsTrue(mw.GetCurrentDayPickupsCount > 0, "CurrentDayPickupsCount")
             Assert.IsTrue(mw.GetCurrentDayRoutesCount > 0, "CurrentDayRoutesCount")
             ' The windows of the day that is still in the tables reopen where ScreenPositions has them.

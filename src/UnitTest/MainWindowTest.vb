@@ -24,9 +24,7 @@ Namespace UnitTest
         End Sub
 
         <Test()> Public Sub TestBeginOperations()
-            ShowMainWindow(mw)
-            mw.BeginOperations()
-            mainwindow.aTimer.Enabled = False
+            StartMainWindow(mw)
 
             ' The customer list is Shared on mainwindow, so this checks what BeginOperations
             ' loaded for every window.

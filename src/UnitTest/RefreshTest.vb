@@ -42,7 +42,7 @@ Namespace UnitTest
         Assert.AreEqual(2, Scalar("select count(*) from CurrentDayPickups where CDPChecked = 0"))
 
         mainwindow.strHostname = "TestB"
-        Assert.IsFalse(CType(PickupControl(Child(Of frmRoute)(mwb, "01"), 0, "chkD_"), CheckBox).Checked)
+        Assert.IsFalse(chkB.Checked)
         mwb.CheckPickups()
         Assert.IsTrue((mainwindow.dstCurrentDayPickupsDisplay.Tables(0).Rows(0)("CDPDispatched") > 0), "Dispatched set to true")
         Assert.IsTrue(CType(PickupControl(Child(Of frmRoute)(mwb, "01"), 0, "chkD_"), CheckBox).Checked)

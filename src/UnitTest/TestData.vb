@@ -61,22 +61,17 @@ Namespace UnitTest
         End Function
 
         ''' <summary>
-        ''' A main window after its first paint's start-up, with the timer's sync checks left to
-        ''' the tests.
+        ''' A main window shown and started as at its first paint, with the timer's sync checks left
+        ''' to the tests.
         ''' </summary>
         Public Function StartMainWindow(Optional ByVal mw As mainwindow = Nothing) As mainwindow
             If mw Is Nothing Then mw = New mainwindow
-            ShowMainWindow(mw)
+            mw.blnFirstLoad = False
+            mw.Show()
             mw.BeginOperations()
             mainwindow.aTimer.Enabled = False
             Return mw
         End Function
-
-        ''' <summary>Shown as the program shows it, but with the start-up left to the test.</summary>
-        Public Sub ShowMainWindow(ByVal mw As mainwindow)
-            mw.blnFirstLoad = False
-            mw.Show()
-        End Sub
 
         ''' <summary>
         ''' Default Routes with the default drivers kept, then Start of Day: the route windows of
@@ -102,8 +97,8 @@ Namespace UnitTest
         ''' <summary>The pickup rows that a route window shows, as their customer buttons' captions.</summary>
         Public Function Shown(ByVal frmRouteWindow As frmRoute) As String
             Dim strShown As String = ""
-            For Each pnlPickup As Control In frmRouteWindow.pnlContainer.Controls
-                strShown &= PickupControl(frmRouteWindow, frmRouteWindow.pnlContainer.Controls.IndexOf(pnlPickup), "btnCust").Text & ";"
+            For intRow As Integer = 0 To frmRouteWindow.pnlContainer.Controls.Count - 1
+                strShown &= PickupControl(frmRouteWindow, intRow, "btnCust").Text & ";"
             Next
             Return strShown
         End Function
