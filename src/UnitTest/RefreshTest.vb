@@ -44,7 +44,7 @@ Namespace UnitTest
         mainwindow.strHostname = "TestB"
         Assert.IsFalse(chkB.Checked)
         mwb.CheckPickups()
-        Assert.IsTrue((mainwindow.dstCurrentDayPickupsDisplay.Tables(0).Rows(0)("CDPDispatched") > 0), "Dispatched set to true")
+        Assert.IsTrue((mainwindow.dstCurrentDayPickupsDisplay.Tables(0).Select("CDPCustomerID = 'ACME'")(0)("CDPDispatched") > 0), "Dispatched set to true")
         Assert.IsTrue(CType(PickupControl(Child(Of frmRoute)(mwb, "01"), 0, "chkD_"), CheckBox).Checked)
         Assert.AreEqual(txtComment.Text, PickupControl(Child(Of frmRoute)(mwb, "02"), 0, "txtComm_").Text)
         Assert.AreEqual(0, Scalar("select count(*) from CurrentDayPickups where CDPChecked = 0 or CDPReceivedTime is null"))
