@@ -57,8 +57,8 @@ Public Class frmDefaultRoutes
       cboDriver.SetBounds(192, 6 + intRow * 28, 160, 21)
       pnlRoutes.Controls.Add(cboDriver)
       cboDriver.DataSource = New DataView(dstRoutesAndDrivers.Tables("DRIVER"))
-      cboDriver.DisplayMember = dstRoutesAndDrivers.Tables("DRIVER").Columns("LastName").ColumnName
-      cboDriver.ValueMember = dstRoutesAndDrivers.Tables("DRIVER").Columns("DriverID").ColumnName
+      cboDriver.DisplayMember = "LastName"
+      cboDriver.ValueMember = "DriverID"
       If IsDBNull(rowRoute("CDRDefaultDriverID")) Then
         cboDriver.SelectedIndex = -1
       Else
