@@ -71,15 +71,20 @@ Namespace UnitTest
         End Sub
 
         <Test()> Public Sub TestAddNewCustomer()
+            ' A route put in as the README shows, with no default driver.
+            Execute("insert into ROUTE2 (RouteID, RouteName) values ('03', 'Midtown')")
             mw = StartMainWindow()
             mw.mnuAddNewCustomer.PerformClick()
             Dim frmNew As frmCustomer = Child(Of frmCustomer)(mw)
             frmNew.txtCustomerID.Text = "GAMMA"
             frmNew.txtCustomerName.Text = "Gamma Inc"
             frmNew.txtCity.Text = "Capital City"
-            frmNew.txtDefaultRouteID.Text = "02"
+            frmNew.txtDefaultRouteID.Text = "03"
+            Raise(frmNew, "txtDefaultRouteID_Leave", frmNew.txtDefaultRouteID, EventArgs.Empty)
+            Assert.AreEqual("Midtown", frmNew.txtDefaultRouteName.Text)
+            Assert.AreEqual("", frmNew.txtDefaultDriverID.Text)
             frmNew.btnSaveAndClose.PerformClick()
-            Assert.AreEqual("Gamma Inc|Capital City|02|" & mainwindow.strHostname & "-Cust-" & mainwindow.intCustomerSyncNumber, FirstRow("select CustomerName, City, DefaultRouteID, CustomerSyncID from CUSTOMER where CustomerID = 'GAMMA'"))
+            Assert.AreEqual("Gamma Inc|Capital City|03|" & mainwindow.strHostname & "-Cust-" & mainwindow.intCustomerSyncNumber, FirstRow("select CustomerName, City, DefaultRouteID, CustomerSyncID from CUSTOMER where CustomerID = 'GAMMA'"))
             ' Closing the form reloads the list that the Customer ID box looks in.
             Assert.IsNull(Child(Of frmCustomer)(mw))
             LookUp("GAMMA")

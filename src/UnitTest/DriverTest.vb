@@ -11,19 +11,33 @@ Namespace UnitTest
             mw = StartMainWindow()
         End Sub
 
-        <Test()> Public Sub TestAddDriver()
+        Private Sub AddDriver(ByVal strDriverID As String, ByVal strLastName As String)
             mw.mnuAddDriver.PerformClick()
             Dim frmDriver As frmAddDriver = Child(Of frmAddDriver)(mw)
             Assert.AreEqual(45, frmDriver.Top)
-            frmDriver.txtDriverID.Text = "D3"
-            frmDriver.txtLastName.Text = "Brown"
+            frmDriver.txtDriverID.Text = strDriverID
+            frmDriver.txtLastName.Text = strLastName
             frmDriver.txtFirstName.Text = "Cy"
             frmDriver.btnAddDriver.PerformClick()
-            Assert.AreEqual("Brown|Cy|" & mainwindow.strHostname & "-Drv-" & mainwindow.intDriverSyncNumber, FirstRow("select LastName, FirstName, DriverSyncID from DRIVER where DriverID = 'D3'"))
             Assert.IsNull(Child(Of frmAddDriver)(mw))
-            ' The new driver is one that Delete Driver(s) can delete.
+        End Sub
+
+        <Test()> Public Sub TestAddDriver()
+            ' Each run of the program counts its sync IDs from 0.
+            mainwindow.intDriverSyncNumber = 0
+            AddDriver("D3", "Brown")
+            Assert.AreEqual("Brown|Cy|" & mainwindow.strHostname & "-Drv-1", FirstRow("select LastName, FirstName, DriverSyncID from DRIVER where DriverID = 'D3'"))
+            ' After a restart, the driver added and then deleted in Delete Driver(s) is the only
+            ' one removed.
+            mainwindow.intDriverSyncNumber = 0
+            mw = StartMainWindow()
+            AddDriver("D4", "White")
             mw.mnuDeleteDrivers.PerformClick()
-            Assert.AreEqual(3, Child(Of frmDeleteDrivers)(mw).clstDrivers.Items.Count)
+            Dim frmDelete As frmDeleteDrivers = Child(Of frmDeleteDrivers)(mw)
+            Assert.AreEqual("White", frmDelete.clstDrivers.GetItemText(frmDelete.clstDrivers.Items(3)))
+            frmDelete.clstDrivers.SetItemChecked(3, True)
+            frmDelete.btnDeleteDrivers.PerformClick()
+            Assert.AreEqual("D1,D2,D3", Scalar("select string_agg(DriverID, ',' order by DriverID) from DRIVER"))
         End Sub
 
         <Test()> Public Sub TestAddDriverRefused()

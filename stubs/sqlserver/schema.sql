@@ -11,7 +11,7 @@ create table DRIVER (
 create table ROUTE2 (
   RouteID varchar(2) primary key,
   RouteName varchar(20),
-  DefaultDriverID varchar(4),
+  DefaultDriverID varchar(4) not null default '',
   DriverMessage varchar(100),
   RouteSyncID varchar(50)
 );
@@ -132,24 +132,15 @@ create view vDefaultRoutes as
   select r.RouteID, r.RouteName, r.DefaultDriverID, d.LastName, r.DriverMessage
   from ROUTE2 r left join DRIVER d on d.DriverID = r.DefaultDriverID;
 
--- Gives every empty or repeated sync ID a value of its own; the program deletes drivers and
--- updates customers by them.
+-- Gives every row a sync ID of the server's own form made from its key. Each run of the program
+-- counts its sync IDs from 0, so an ID that an earlier run left would meet a later run's; the
+-- program deletes drivers and updates customers by them.
 create function p_refresh_syncids() returns void language sql as $$
-  update CUSTOMER set CustomerSyncID = 'SRV-Cust-' || CustomerTableID
-   where coalesce(CustomerSyncID, '') = ''
-      or CustomerSyncID in (select CustomerSyncID from CUSTOMER group by CustomerSyncID having count(*) > 1);
-  update DRIVER set DriverSyncID = 'SRV-Drv-' || DriverID
-   where coalesce(DriverSyncID, '') = ''
-      or DriverSyncID in (select DriverSyncID from DRIVER group by DriverSyncID having count(*) > 1);
-  update ROUTE2 set RouteSyncID = 'SRV-Rte-' || RouteID
-   where coalesce(RouteSyncID, '') = ''
-      or RouteSyncID in (select RouteSyncID from ROUTE2 group by RouteSyncID having count(*) > 1);
-  update CurrentDayRoutes set CDRSyncID = 'SRV-CDR-' || CurrentDayRouteID
-   where coalesce(CDRSyncID, '') = ''
-      or CDRSyncID in (select CDRSyncID from CurrentDayRoutes group by CDRSyncID having count(*) > 1);
-  update CurrentDayPickups set CDPSyncID = 'SRV-CDP-' || CurrentDayPickupID
-   where coalesce(CDPSyncID, '') = ''
-      or CDPSyncID in (select CDPSyncID from CurrentDayPickups group by CDPSyncID having count(*) > 1);
+  update CUSTOMER set CustomerSyncID = 'SRV-Cust-' || CustomerTableID;
+  update DRIVER set DriverSyncID = 'SRV-Drv-' || DriverID;
+  update ROUTE2 set RouteSyncID = 'SRV-Rte-' || RouteID;
+  update CurrentDayRoutes set CDRSyncID = 'SRV-CDR-' || CurrentDayRouteID;
+  update CurrentDayPickups set CDPSyncID = 'SRV-CDP-' || CurrentDayPickupID;
 $$;
 
 -- End of Day: the day's pickups that are not deleted and the day's routes go to the archive.
