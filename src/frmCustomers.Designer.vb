@@ -437,7 +437,7 @@ Partial Public Class frmCustomer
         "hone, Contact, ClosingTime, Comment, DefaultRouteID) VALUES (?, ?, ?, ?, ?, ?, ?" & _
         ", ?, ?, ?, ?)"
         Me.OdbcInsertCommand1.Connection = Me.cnnCustomer
-        Me.OdbcInsertCommand1.Parameters.Add(New System.Data.Odbc.OdbcParameter("CustomerID", System.Data.Odbc.OdbcType.VarChar, 5, "CustomerID"))
+        Me.OdbcInsertCommand1.Parameters.Add(New System.Data.Odbc.OdbcParameter("CustomerID", System.Data.Odbc.OdbcType.VarChar, 10, "CustomerID"))
         Me.OdbcInsertCommand1.Parameters.Add(New System.Data.Odbc.OdbcParameter("CustomerName", System.Data.Odbc.OdbcType.VarChar, 30, "CustomerName"))
         Me.OdbcInsertCommand1.Parameters.Add(New System.Data.Odbc.OdbcParameter("Address1", System.Data.Odbc.OdbcType.VarChar, 30, "Address1"))
         Me.OdbcInsertCommand1.Parameters.Add(New System.Data.Odbc.OdbcParameter("Address2", System.Data.Odbc.OdbcType.VarChar, 30, "Address2"))

@@ -67,7 +67,7 @@ Partial Public Class frmCustomer
         ' the form becomes read-only. The "Close" caption is what btnSaveAndClose_Click tests to
         ' close without saving, so the caption and that test must change together.
         If txtInputCustomerName.Text <> "" Or txtInput.Text <> "" Then
-            ' ShowCustomer looks the customer up by txtInput only.
+            ' ShowCustomer looks the customer up by txtInput or by txtInputCustomerName.
             ShowCustomer()
             btnSaveAndClose.Text = "Close"
             btnSaveAndAddAnother.Enabled = False
@@ -128,7 +128,8 @@ Partial Public Class frmCustomer
 #Region " SaveCustomer()"
     ''' <summary>
     ''' This chooses UPDATE or INSERT by the same hidden-input test as Load. Database errors are
-    ''' shown in a message box and not rethrown.
+    ''' shown in a message box and not rethrown. blnSaveCustomer ends False when a duplicate ID or
+    ''' a database error stopped the save.
     ''' </summary>
     Private Sub SaveCustomer()
 
@@ -177,10 +178,13 @@ Partial Public Class frmCustomer
         ' This makes the later Fill of the shared list add the table's primary key.
         mainwindow.dadGetCustomerList.MissingSchemaAction = MissingSchemaAction.AddWithKey
         Dim strCustomerID As String
-        ' The duplicate check runs only after a key was pressed in txtCustomerID.
+        ' The duplicate check runs only after a key was pressed in txtCustomerID, and a duplicate
+        ' stops the save.
+        blnSaveCustomer = True
         If blnCustomerIDChanged Then
             strCustomerID = CheckCustomerID()
         End If
+        If blnSaveCustomer = False Then Exit Sub
 
         If txtInput.Text <> "" Or txtInputCustomerName.Text <> "" Then 'The cust ID exists already
             strUpdateCustomer = "UPDATE Customer SET "
@@ -232,6 +236,7 @@ Partial Public Class frmCustomer
                 mainwindow.dadGetCustomerList.UpdateCommand.ExecuteNonQuery()
             Catch ex As Exception
                 MessageBox.Show("frmCustomer SaveCustomer() mainwindow.dadGetCustomerList.UpdateCommand catch-22 jqd" + ControlChars.CrLf + "Msg: " + ControlChars.CrLf + ex.Message)
+                blnSaveCustomer = False
             End Try
             Try
                 ' The list is refilled so later duplicate checks see the updated values.
@@ -291,6 +296,7 @@ Partial Public Class frmCustomer
                 mainwindow.dadGetCustomerList.InsertCommand.ExecuteNonQuery()
             Catch ex As Exception
                 MessageBox.Show("frmCustomer SaveCustomer()  AddCust mainwindow.dadGetCustomerList.InsertCommand.ExecutedNonQuery() " + "catch-22 jqd" + ControlChars.CrLf + "Msg: " + ControlChars.CrLf + ex.Message)
+                blnSaveCustomer = False
 
             End Try
             strInsertCustomer = Nothing
@@ -311,9 +317,9 @@ Partial Public Class frmCustomer
 
 #Region " CheckCustomerID()"
     ''' <summary>
-    ''' This compares the typed ID against every cached row and shows a message for each match. With
-    ''' an empty list the loop does not run, and blnSaveCustomer keeps its previous value. It
-    ''' returns the typed ID unchanged.
+    ''' This compares the typed ID against the cached rows and stops at the first match, which shows
+    ''' a message and clears blnSaveCustomer. With an empty list the loop does not run, and
+    ''' blnSaveCustomer keeps its previous value. It returns the typed ID unchanged.
     ''' </summary>
     Public Function CheckCustomerID()
         Dim intCounter As Integer
@@ -322,6 +328,7 @@ Partial Public Class frmCustomer
             If mainwindow.dstGetCustomerList.Tables(0).Rows(intCounter).Item("CustomerID") = strCustomerID Then
                 MsgBox("The Customer ID " & strCustomerID & " already exists for " & mainwindow.dstGetCustomerList.Tables(0).Rows(intCounter).Item("CustomerName") & "." & vbLf & "Please try another.")
                 blnSaveCustomer = False
+                Exit For
             Else
                 blnSaveCustomer = True
             End If
@@ -332,6 +339,7 @@ Partial Public Class frmCustomer
 
 #Region " ShowCustomer()"
     ''' <summary>
+    ''' The customer is the one whose ID is in txtInput or whose name is in txtInputCustomerName.
     ''' The INNER JOIN returns no row for a customer whose DefaultRouteID has no match in
     ''' vDefaultRoutes. Rows(0) then throws, the catch below shows the ID and exits, and the fields
     ''' stay blank while Load still locks them.
@@ -349,10 +357,11 @@ Partial Public Class frmCustomer
                     "CUSTOMER.Contact, CUSTOMER.Comment, CUSTOMER.ClosingTime, CUSTOMER.DefaultRouteID, CUSTOMER.CustomerSyncID, "
         strSelect &= "vDefaultRoutes.LastName, vDefaultRoutes.RouteName, vDefaultRoutes.DefaultDriverID "
         strSelect &= "FROM CUSTOMER INNER JOIN vDefaultRoutes ON CUSTOMER.DefaultRouteID = vDefaultRoutes.RouteID "
-        strSelect &= "where CustomerID = ?"
+        strSelect &= "where CustomerID = ? or CustomerName = ?"
 
         adptrCustomer = New OdbcDataAdapter(strSelect, cnnCustomer)
         adptrCustomer.SelectCommand.Parameters.AddWithValue("CustomerID", txtInput.Text)
+        adptrCustomer.SelectCommand.Parameters.AddWithValue("CustomerName", txtInputCustomerName.Text)
         cbuilderCustomer = New OdbcCommandBuilder(adptrCustomer)
         dstCustomer = New System.Data.DataSet("Customer")
         adptrCustomer.SelectCommand.Connection = cnnCustomer
@@ -451,7 +460,8 @@ Partial Public Class frmCustomer
             rowdrTest = DsRoutesAndDrivers1.Tables("ROUTE2").Rows.Find(strRouteID)
             If rowdrTest IsNot Nothing Then
                 txtDefaultRouteName.Text = rowdrTest.Item("RouteName")
-                txtDefaultDriverID.Text = rowdrTest.Item("DefaultDriverID")
+                ' A route with no default driver holds a null here, which ToString turns into "".
+                txtDefaultDriverID.Text = rowdrTest.Item("DefaultDriverID").ToString()
             End If
         End If
     End Sub
@@ -472,7 +482,7 @@ Partial Public Class frmCustomer
             Call CheckCustomerName()
             If blnCityOkay = True And blnCustomerNameOkay = True And blnDefaultRouteOkay = True Then
                 Call SaveCustomer()
-                Me.Close()
+                If blnSaveCustomer Then Me.Close()
             End If
         End If
     End Sub

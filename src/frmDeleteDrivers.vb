@@ -33,6 +33,9 @@ Public Class frmDeleteDrivers
       dadDrivers.Fill(dstDrivers, "DRIVER")
     Catch ex As Exception
       MsgBox("CATCH@ frmCustomer.Load filling DsCustomers_frmCustomer1: ex.message = [" & ex.Message & "]" & vbLf)
+      ' With no drivers read, the list stays empty and the connection is closed.
+      dadDrivers.SelectCommand.Connection.Close()
+      Exit Sub
     End Try
 
     clstDrivers.DataSource = dstDrivers.Tables(0)
@@ -86,6 +89,7 @@ Public Class frmDeleteDrivers
         Catch ex As Exception
           'There is probably an integrity error because the record is still in use.
           Debug.Write("CATCH@ frmDeleteDrivers.DeleteDrivers trying DeleteCommand " & vbLf)
+          MsgBox("The driver " & clstDrivers.Text & " was not deleted." & vbLf & ex.Message)
         End Try
       End If
       strCurrentDriverSyncID = ""

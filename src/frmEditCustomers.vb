@@ -24,6 +24,9 @@ Public Class frmEditCustomers
 
   Private Sub frmEditCustomers_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
+    cnnEditCustomers.ConnectionString = mainwindow.strLocalConnection
+    cmdEditCustomersSelect.CommandText = "SELECT * FROM CUSTOMER"
+    dadEditCustomers.SelectCommand = cmdEditCustomersSelect
     dadEditCustomers.SelectCommand.Connection = cnnEditCustomers
     Try
       Me.dadEditCustomers.Fill(Me.dstEditCustomers, "CUSTOMER")
@@ -33,6 +36,7 @@ Public Class frmEditCustomers
       dgEditCustomers.Expand(-1)
     Catch ex As Exception
       Debug.Write(ex.StackTrace)
+      MessageBox.Show("frmEditCustomers Load() dadEditCustomers.Fill(dstEditCustomers)" + ControlChars.CrLf + "Msg: " + ControlChars.CrLf + ex.Message)
     End Try
   End Sub
 

@@ -29,9 +29,8 @@ Public Class frmRestoreFromArchive
     End Sub
 
     Private Sub frmRestoreFromArchive_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' The date sits between # delimiters, and Today turns into text using the current
-        ' culture's date format.
-        Dim strGetHistoryArchive As String = "select * from PickupArchive where PAPickupDate = #" & Today & "#"
+        ' Today goes in as a parameter, so no culture's date format is involved.
+        Dim strGetHistoryArchive As String = "select * from PickupArchive where PAPickupDate = ?"
 
         Dim i As Integer
 
@@ -40,12 +39,13 @@ Public Class frmRestoreFromArchive
         Dim dstDisplayArchive As New DataSet
 
         dcmDisplayArchive.CommandText = strGetHistoryArchive
+        dcmDisplayArchive.Parameters.AddWithValue("PAPickupDate", Today)
         dcmDisplayArchive.Connection = OdbcConnection1
         dcmDisplayArchive.Connection.ConnectionString = mainwindow.strLocalConnection
         DisplayArchiveDataAdapter.SelectCommand = dcmDisplayArchive
 
         ' Opened here, the connection stays open after Fill, because Fill only closes a connection
-        ' it opened itself.
+        ' it opened itself, so it is closed once the fill is done.
         If DisplayArchiveDataAdapter.SelectCommand.Connection.State <> ConnectionState.Open Then
             DisplayArchiveDataAdapter.SelectCommand.Connection.Open()
         End If
@@ -55,6 +55,10 @@ Public Class frmRestoreFromArchive
 
         Catch ex As Exception
             Debug.Write("CATCH@ DisplayArchive filling dstDisplayArhive - " & ex.Message & " - " & ex.TargetSite.Name & " " & vbLf)
+            MessageBox.Show("frmRestoreFromArchive Load() filling dstDisplayArchive" & vbCrLf & "Msg: " & ex.Message)
+            Exit Sub
+        Finally
+            DisplayArchiveDataAdapter.SelectCommand.Connection.Close()
         End Try
 
         ' Restore is added after Fill, so it is not part of the query and every row starts with

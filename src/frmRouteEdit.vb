@@ -68,8 +68,8 @@ Public Class frmRouteEdit
         ' The builder supplies the UPDATE command that the designer adapter lacks.
         objBuilder = New OdbcCommandBuilder(daptRoutes_frmRouteEdit)
 
-        ' Quotes are doubled for a SQL literal, so O'Neil becomes O''Neil.
-        If IsDBNull(txtDriverMessage.Text) Then strMessage = "" Else strMessage = Replace(txtDriverMessage.Text, "'", "''")
+        ' The message goes through the adapter's parameters, so it is stored as typed.
+        If IsDBNull(txtDriverMessage.Text) Then strMessage = "" Else strMessage = txtDriverMessage.Text
 
         'insert or update
         If strRouteID <> "" Then
@@ -100,9 +100,9 @@ Public Class frmRouteEdit
                 daptRoutes_frmRouteEdit.Update(DsRoutes_frmRouteEdit1, "Route2")
 
             Catch ex As Exception
-
-
-
+                ' The form stays open with the edits, so they are not lost.
+                MessageBox.Show("frmRouteEdit SaveRoute() update Route2" & vbCrLf & "Msg: " & ex.Message)
+                Exit Sub
             End Try
 
             SQL = Nothing
@@ -128,9 +128,9 @@ Public Class frmRouteEdit
                 daptRoutes_frmRouteEdit.Update(DsRoutes_frmRouteEdit1, "Route2")
 
             Catch ex As Exception
-
-
-
+                ' A route that was not saved gets no screen position, and the form stays open.
+                MessageBox.Show("frmRouteEdit SaveRoute() insert Route2" & vbCrLf & "Msg: " & ex.Message)
+                Exit Sub
             End Try
 
             ' Only new routes get a screen-position record.
@@ -139,8 +139,7 @@ Public Class frmRouteEdit
         End If
 
 
-        ' The form closes whether or not the update succeeded, because update errors are caught
-        ' without notice.
+        ' The form closes once the route is saved; a failed save is shown and keeps it open.
         Me.Close()
 
 

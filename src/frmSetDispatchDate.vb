@@ -47,9 +47,11 @@ Public Class frmSetDispatchDate
         ' compared with Today.
         Dim strDtpkrDate As String = dpkrSetDispatchDate.Value.ToShortDateString
         If CDate(strDtpkrDate) > Today Then
-            ' The button starts disabled in the designer and is never disabled again, so an
-            ' untouched value can only be accepted by closing the window another way.
+            ' The button starts disabled in the designer, so an untouched value can only be
+            ' accepted by closing the window another way.
             Me.btnSetDispatchDate.Enabled = True
+        Else
+            Me.btnSetDispatchDate.Enabled = False
         End If
     End Sub
 

@@ -12,8 +12,8 @@ Partial Public Class mainwindow
 #Region "Populate and display data sets"
     ''' <summary>
     ''' Copies the selected Pickup rows into CurrentDayPickups, each tagged with this station's host
-    ''' name. Runs at most once until blnCDPPopulated is cleared, and returns True whatever
-    ''' happened.
+    ''' name. Runs at most once until blnCDPPopulated is cleared, and returns False only when the
+    ''' Pickup rows could not be read.
     ''' </summary>
     Public Function PopulateCurrentDayPickups() As Boolean
         'Only do this if blnCDPPopulated is false
@@ -48,6 +48,8 @@ Partial Public Class mainwindow
                 daptPickups.Fill(dsGetPickups)
             Catch ex As Exception
                 MessageBox.Show("PopulateCurrentdaypickups() dsGetPickups Catch-22 telveria" & vbCrLf & "MSG: " & vbCrLf & ex.Message & vbCrLf & "Stack: " & vbCrLf & ex.StackTrace)
+                AllowRefresh = True
+                Return False
             End Try
 
             cmdinsert = New Odbc.OdbcCommand()
@@ -263,7 +265,7 @@ Partial Public Class mainwindow
 #Region "Start Of Day and End Of Day"
     ''' <summary>
     ''' Pickups are copied before routes are fetched, and menus are set before the timer starts.
-    ''' blnCDPPopulated ends True because PopulateCurrentDayPickups always returns True.
+    ''' blnCDPPopulated ends True unless the Pickup rows could not be read.
     ''' </summary>
     Public Sub StartOfDay()
         'If the CDP have not yet been assigned, assign them
@@ -282,7 +284,8 @@ Partial Public Class mainwindow
     End Sub
 
     ''' <summary>
-    ''' Archives before clearing, so the day's rows are saved before they are deleted.
+    ''' Archives before clearing, so the day's rows are saved before they are deleted; a failed
+    ''' archive leaves them in place.
     ''' </summary>
     Public Sub EndOfDay()
         Dim intRoute As Integer
@@ -295,8 +298,7 @@ Partial Public Class mainwindow
         strPromptTitle = "End of Day"
         strPromptResult = MsgBox(strPromptText, strPromptButtons, strPromptTitle)
         ' 6 is MsgBoxResult.Yes.
-        If strPromptResult = 6 Then
-            MoveToArchive()
+        If strPromptResult = 6 AndAlso MoveToArchive() Then
             CleanUpData()
             dstCurrentDayRoutesDisplay.Clear()
             dstCurrentDayPickupsDisplay.Clear()
@@ -304,10 +306,9 @@ Partial Public Class mainwindow
             MsgBox("End of Day succeeded.")
         End If
 
-        ' Get rid of unsent data.
-        If File.Exists(strPathToIniFile & "\unsentdata.txt") Then
-            ' This block runs whether or not the user confirmed. File number 2 is released before
-            ' the file is deleted.
+        ' Get rid of unsent data, only when the user confirmed.
+        If strPromptResult = 6 And File.Exists(strPathToIniFile & "\unsentdata.txt") Then
+            ' File number 2 is released before the file is deleted.
             FileClose(2)
             File.Delete(strPathToIniFile & "\unsentdata.txt")
         End If
@@ -352,7 +353,8 @@ Partial Public Class mainwindow
 
     ''' <summary>
     ''' Loads the customer list over OdbcConnection2 and closes that connection after the fill. A
-    ''' failed fill is ignored, and both counts start equal to the number of rows loaded.
+    ''' failed fill is shown and leaves the list and counts as they were; otherwise both counts
+    ''' start equal to the number of rows loaded.
     ''' </summary>
     Public Sub GetCustomers()
         Dim strselect As String
@@ -374,6 +376,9 @@ Partial Public Class mainwindow
                 dadGetCustomerList.SelectCommand.Connection.Close()
             End If
         Catch ex As Exception
+            MessageBox.Show("GetCustomers() dadGetCustomerList.Fill(dstGetCustomerList)" & vbCrLf & "MSG: " & ex.Message)
+            dadGetCustomerList.SelectCommand.Connection.Close()
+            Exit Sub
         End Try
         intCustomerCount = dstGetCustomerList.Tables(0).Rows.Count
         intPreviousCustomerCount = dstGetCustomerList.Tables(0).Rows.Count
@@ -392,11 +397,11 @@ Partial Public Class mainwindow
 
         For i = 0 To dstGetCustomerList.Tables(0).Rows.Count - 1
             Try
-                strCustomerID = dstGetCustomerList.Tables(0).Rows(i).Item("CustomerID")
-                ' The typed ID is used as a regular expression, and the equal-length test makes it
-                ' a whole-string comparison. A "." in the typed text matches any character, so
-                ' "A.1" would also find "AB1".
-                If Len(strCustomerID) = Len(strCustomerIDTest) And Regex.IsMatch(strCustomerID, strCustomerIDTest) Then
+                ' Spaces behind the ID in the database are dropped, as in GetCustomerName.
+                strCustomerID = RTrim(dstGetCustomerList.Tables(0).Rows(i).Item("CustomerID"))
+                ' The typed ID is escaped into a literal pattern, and the equal-length test makes it
+                ' a whole-string comparison, so "A.1" finds only "A.1".
+                If Len(strCustomerID) = Len(strCustomerIDTest) And Regex.IsMatch(strCustomerID, Regex.Escape(strCustomerIDTest)) Then
                     rowCustomer = dstGetCustomerList.Tables(0).Rows(i)
                     intCustomerTableID = rowCustomer("CustomerTableID")
                     ' A null column leaves its text box as it was, since nothing is cleared first.
@@ -539,6 +544,8 @@ Partial Public Class mainwindow
                     MessageBox.Show("lstCustomers_KeyDown() CustomerNameAndCity Catch-22 telveria")
                 End Try
             Next intEnter
+            ' With no customer selected there is nothing to fill in.
+            If strEnter Is Nothing Then Exit Sub
             txtCustomerID.Text = sender.selectedvalue ' Puts the customer id in the text box.
             intDash = strEnter.IndexOf("@")
 
@@ -594,7 +601,7 @@ Partial Public Class mainwindow
 
             ' Labels are cleared on each row that does not match, so they hold text only if a
             ' match stops the loop.
-            If strCustomerID.Length = strCustomerIDTest.Length And Regex.IsMatch(strCustomerID, strCustomerIDTest) Then
+            If strCustomerID.Length = strCustomerIDTest.Length And Regex.IsMatch(strCustomerID, Regex.Escape(strCustomerIDTest)) Then
                 lblCustomerName.Text = dstGetCustomerList.Tables(0).Rows(i).Item("CustomerName")
                 lblCustomerCity.Text = dstGetCustomerList.Tables(0).Rows(i).Item("City")
                 ' Besides name and city, the matched customer's default route is filled in here.

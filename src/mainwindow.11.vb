@@ -174,8 +174,8 @@ Partial Public Class mainwindow
     '       OUTPUTS: call ExitGardadexExpress
     '==================================================================
     Public Sub mainwindow_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
-        ' Closing also calls ExitGardadexExpress, so one close of the main window runs it from
-        ' both events unless the first call reached End.
+        ' Closing calls ExitGardadexExpress first and cancels the close when it returns, so this
+        ' runs only for a close that Closing let through.
         ExitGardadexExpress()
 
     End Sub
@@ -231,14 +231,16 @@ Partial Public Class mainwindow
                 "Click 'Yes' to leave the data, 'No' to delete it."
                 intStyle = MsgBoxStyle.YesNoCancel
                 strPrompt = "Current Day Data Found"
-                ' Yes, No or Cancel can come back; only Yes is handled below.
+                ' Yes, No or Cancel can come back.
                 intYesNo = MsgBox(strMessage, intStyle, strPrompt)
                 Select Case intYesNo
                     ' MsgBoxResult.Yes and DialogResult.Yes share the same underlying value, so
-                    ' this matches a Yes answer. No and Cancel leave the Select without ending,
-                    ' and the method returns to its caller.
+                    ' this matches a Yes answer, which leaves the data. Cancel leaves the Select
+                    ' without ending, and the method returns to its caller.
                     Case Windows.Forms.DialogResult.Yes
-                        ' CleanUpData runs before End, so the current-day tables are handled
+                        End  'End Application
+                    Case Windows.Forms.DialogResult.No
+                        ' CleanUpData runs before End, so the current-day tables are emptied
                         ' before the process stops.
                         CleanUpData()
                         End  'End Application
@@ -600,10 +602,10 @@ Partial Public Class mainwindow
                 ShowPickups(MdiChildren(intMyCountEverythingVariable).Text.Substring(0, 2), _
                     MdiChildren(intMyCountEverythingVariable))
             Next
+            ' Only the flag set here is cleared; after the refusal it stays with the window that
+            ' set it.
+            blnWindowOpen = False
         End If
-        ' This reset runs in both branches, so after the refusal message the flag is also clear
-        ' and the next call goes ahead.
-        blnWindowOpen = False
 
     End Sub
 
@@ -684,14 +686,15 @@ Partial Public Class mainwindow
 
 
     ''' <summary>
-    ''' e.Cancel is never set, so this never stops the close; Closed then calls ExitGardadexExpress
-    ''' again.
+    ''' ExitGardadexExpress ends the program unless the user cancels, so a return here cancels the
+    ''' close.
     ''' </summary>
     Private Sub mainwindow_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) _
             Handles Me.CLosing
         'NOT SURE ABOUT CANCELEVENTARGS - BE AWARE
         'CALLS     CleanUpData() with MsgBox; that should be in menu-Exit
         ExitGardadexExpress()
+        e.Cancel = True
     End Sub
 
 
@@ -709,8 +712,8 @@ Partial Public Class mainwindow
         'so - we search the dataset's tables(0) datarow's collection
         'for a match to the accessed record's customerID and exit on first match
         Dim K2 As Integer = 0
-        ' StrTemp2 stays Nothing unless some row's CustomerID equals the selected value; the
-        ' parsing below relies on a match.
+        ' StrTemp2 stays Nothing unless some row's CustomerID equals the selected value, and then
+        ' there is nothing to fill in.
         Dim StrTemp2 As String
         For K2 = 0 To dstGetCustomerList.Tables(0).Rows.Count - 1
             Try
@@ -725,6 +728,7 @@ Partial Public Class mainwindow
                 MessageBox.Show("lstCustomers_DoubleClick() CustomerNameAndCity Catch-22 xyz")
             End Try
         Next
+        If StrTemp2 Is Nothing Then Exit Sub
 
         ' The ID comes straight from the list's SelectedValue, not from the matched row.
         txtCustomerID.Text = CType(sender.selectedvalue, String)

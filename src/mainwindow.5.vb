@@ -57,7 +57,7 @@ Partial Public Class mainwindow
         ' This server gets a fixed database name and a Windows login. The DbName, user and
         ' password read above are not used in this branch.
         If strServer = "devdb.example" Then
-            strGuts = "Driver={SQL Server};Server=" & "devdb.example" & ";Database=" & "gardadex_development" & ";Trusted Connection=True;"
+            strGuts = "Driver={SQL Server};Server=" & "devdb.example" & ";Database=" & "gardadex_development" & ";Trusted_Connection=Yes;"
         Else
             ' Example: server S, catalog D and user U give "Provider=SQLOLEDB;Driver={SQL
             ' Server};Server=S; Initial Catalog=D;Uid=U;PWD=" followed by the password.
@@ -246,7 +246,8 @@ Partial Public Class mainwindow
     ' ONTIMER
     Public Sub OnTimer(ByVal source As Object, ByVal e As System.Timers.ElapsedEventArgs)
         Dim dblTime1 As Double = DateAndTime.Timer
-        Dim intHowManyPickupsToday As Int16
+        ' Static, so a skipped tick shows the count of the last tick that ran.
+        Static intHowManyPickupsToday As Int16
         ' A tick does work only when refresh is allowed, no earlier tick is still busy, and
         ' blnWindowOpen is False.
         If AllowRefresh = True And blnTimerRunning = False And blnWindowOpen = False Then
@@ -315,7 +316,8 @@ Partial Public Class mainwindow
         sysTimer = New System.Timers.Timer
         ' Hook up the Elapsed event for the timer. 
         AddHandler sysTimer.Elapsed, New System.Timers.ElapsedEventHandler(AddressOf OnSystemMessagesTimer)
-        ' Polled every 10 ms. The handler runs on a thread-pool thread.
+        ' Polled every 10 ms. The handler runs on a thread-pool thread, so CheckSystemMessages
+        ' hands the text to the window's own thread.
         sysTimer.Interval = 10
         sysTimer.Enabled = True
     End Sub
@@ -331,7 +333,7 @@ Partial Public Class mainwindow
     Public Sub CheckSystemMessages()
         ' Len of Nothing is 0, so an empty or unset message leaves the bar unchanged.
         If Len(strSystemMessage) > 0 Then
-            sbarMain.Text = strSystemMessage
+            sbarMain.BeginInvoke(New myDisplayMessageDelegate(Sub(Message) sbarMain.Text = Message), strSystemMessage)
             strSystemMessage = ""
         End If
 
@@ -371,7 +373,10 @@ Partial Public Class mainwindow
             Try
                 .Fill(dstCustomerCount, "CUSTOMER")
             Catch ex As Exception
-                MessageBox.Show("exception in CheckCustomers-dstCustomerCount Catch22 dbg ")
+                MessageBox.Show("exception in CheckCustomers-dstCustomerCount Catch22 dbg " & ex.Message)
+                ocnGetCustomerCount.Dispose()
+                blnCheckingCustomers = False
+                Exit Sub
             End Try
 
         End With
@@ -461,7 +466,8 @@ Partial Public Class mainwindow
                 MessageBox.Show("CheckPickups dadPickupCount.Fill(dstPickupCount)" & _
                                 "Catch-22 dbg" & vbCrLf & "MSG: " & vbCrLf & _
                                 ex.Message)
-
+                .SelectCommand.Connection.Close()
+                Exit Sub
             End Try
             intPickupsCount = dstPickupCount.Tables(0).Rows.Count
             intUpdateIndex = intPickupsCount
@@ -634,7 +640,9 @@ Partial Public Class mainwindow
         Try
             dadCheckRoutes.Fill(dstCheckRoutes, "CurrentDayRoutes")
         Catch ex As Exception
-            MessageBox.Show("CheckRoutes() fill dstRouteCount Catch-22 dbg")
+            MessageBox.Show("CheckRoutes() fill dstRouteCount Catch-22 dbg" & vbCrLf & "MSG: " & ex.Message)
+            ocnLocalCurrentDayRoutinesConnection.Dispose()
+            Exit Sub
         End Try
         intRouteCount = dstCheckRoutes.Tables(0).Rows.Count
 
@@ -667,9 +675,13 @@ Partial Public Class mainwindow
             For intControl = 0 To Me.MdiChildren.Length - 1
                 If strRouteID = Me.MdiChildren(intControl).Text.Substring(0, 2) Then
                     ' Relies on the route window's control order: index 3 gets the driver name and
-                    ' index 0 the driver message.
-                    Me.MdiChildren(intControl).Controls.Item(3).Text = strDriverLastName
-                    Me.MdiChildren(intControl).Controls.Item(0).Text = strDriverMessage
+                    ' index 0 the driver message. The timer runs this check on a thread-pool thread,
+                    ' so they are set on the window's own thread through Invoke.
+                    Dim frmRouteWindow As Form = Me.MdiChildren(intControl)
+                    frmRouteWindow.Invoke(New MethodInvoker(Sub()
+                                                                frmRouteWindow.Controls.Item(3).Text = strDriverLastName
+                                                                frmRouteWindow.Controls.Item(0).Text = strDriverMessage
+                                                            End Sub))
                     ' UPDATE CDR
                     Dim strSQLCDRUpdate As String
                     ' A record is marked checked only when a window for its route is open.
@@ -806,6 +818,8 @@ Partial Public Class mainwindow
             dadGetCurrentDayRoutesCount.Fill(dstGetCurrentDayRoutesCount)
         Catch ex As Exception
             MessageBox.Show("GetCurrentDayRoutesCount fill dstGetCurrentDayRoutesCount Catch-22 dbg" & ex.Message)
+            ' A count that could not be read is taken as no routes, so startup goes on.
+            Return 0
         End Try
 
         ' count(*) returns one row, so Rows(0).Item(0) holds the count when the query succeeds.
@@ -840,6 +854,7 @@ Partial Public Class mainwindow
             dadGetCurrentDayPickupsCount.Fill(dstGetCurrentDayPickupsCount)
         Catch ex As Exception
             MessageBox.Show("GetCurrentDayPickupsCount fill dstGetCurrentDayPickupsCount Catch-22 dbg" & ex.Message)
+            Return 0
         End Try
 
         intCurrentDayPickupsCount = dstGetCurrentDayPickupsCount.Tables(0).Rows(0).Item(0)

@@ -43,10 +43,11 @@ Partial Public Class mainwindow
                 intScreenWidth += arrScreens(intCount).Bounds.Width
 
                 intY2 = (arrScreens(intCount).Bounds.Height)
-                ' X takes the height of any screen no taller than the screen before it. For
-                ' example, screens of 1920x1080 and 1280x1024 give a width of 3200, X = 1024, and
-                ' a window of 3200 x 999.
-                If intY2 <= intY1 Then
+                ' X takes the height of the first screen and of any screen no taller than the
+                ' screen before it. For example, screens of 1920x1080 and 1280x1024 give a width
+                ' of 3200, X = 1024, and a window of 3200 x 999; 1280x1024 and 1920x1080 give X =
+                ' 1024 too.
+                If intY2 <= intY1 Or intCount = 0 Then
                     X = intY2
                 End If
                 intY1 = intY2
@@ -111,11 +112,12 @@ Partial Public Class mainwindow
         End If
 
         Try
-            ' Fill errors are ignored. The dataset is not cleared first, so rows from an earlier
-            ' fill are still in Tables(0), and Tables(0) must exist for the loop below.
+            ' The dataset is not cleared first, so rows from an earlier fill are still in
+            ' Tables(0). A failed fill is shown and nothing is copied.
             dadGetRouteArchive.Fill(dstGetRouteArchive)
         Catch ex As Exception
-
+            MessageBox.Show("PopulateCurrentDayRoutesFromArchive Fill dstGetRouteArchive" & vbCrLf & "MSG: " & ex.Message)
+            Exit Sub
         End Try
 
 
@@ -162,17 +164,18 @@ Partial Public Class mainwindow
                 strCDRInsert = strCDRInsert & "'" & strLastName & "', "
                 strCDRInsert = strCDRInsert & "'" & strDriverMessage & "', "
                 strCDRInsert = strCDRInsert & "'" & Replace(dstGetRouteArchive.Tables(0).Rows(i).Item("RAStation").ToString, "'", "''") & "', "
-                ' RAChecked goes into the statement unquoted, exactly as its string form reads.
-                strCDRInsert = strCDRInsert & "" & dstGetRouteArchive.Tables(0).Rows(i).Item("RAChecked") & ", "
+                ' RAChecked goes into the statement unquoted, as the 1 or 0 of fixBoolean.
+                strCDRInsert = strCDRInsert & "" & fixBoolean(dstGetRouteArchive.Tables(0).Rows(i).Item("RAChecked")) & ", "
                 strCDRInsert = strCDRInsert & "'" & dstGetRouteArchive.Tables(0).Rows(i).Item("RADate") & "'"
                 strCDRInsert = strCDRInsert & ")"
                 insCommand.CommandText = strCDRInsert
                 Try
-                    ' A failed insert is skipped silently and the loop moves on to the next route.
+                    ' A failed insert is shown and the loop moves on to the next route.
                     dadInsert.InsertCommand.ExecuteNonQuery()
                     strCDRInsert = ""
 
                 Catch ex As Exception
+                    MessageBox.Show("PopulateCurrentDayRoutesFromArchive insert CurrentDayRoutes" & vbCrLf & "MSG: " & ex.Message)
                 End Try
 
 
@@ -285,6 +288,7 @@ Partial Public Class mainwindow
                 dadInsert.InsertCommand.ExecuteNonQuery()
 
             Catch ex As Exception
+                MessageBox.Show("PopulateCurrentDayRoutes insert CurrentDayRoutes" & vbCrLf & "MSG: " & ex.Message)
             End Try
 
 
@@ -528,7 +532,7 @@ Partial Public Class mainwindow
 
     ''' <summary>
     ''' Deletes every row of PickupArchive through its own connection built from strLocalConnection,
-    ''' not OdbcConnection1. Errors are ignored.
+    ''' not OdbcConnection1. A failed delete is shown.
     ''' </summary>
     Public Sub EmptyArchive()
         Dim cmdEmpty As OdbcCommand
@@ -567,7 +571,7 @@ Partial Public Class mainwindow
         Try
             dadEmptyArchive.DeleteCommand.ExecuteNonQuery()
         Catch ex As Exception
-
+            MessageBox.Show("EmptyArchive delete PickupArchive" & vbCrLf & "MSG: " & ex.Message)
         End Try
 
 
@@ -588,10 +592,9 @@ Partial Public Class mainwindow
         drEmpty = Nothing
     End Sub
     ''' <summary>
-    ''' Runs sp_movetoarchive on OdbcConnection1. Any failure is swallowed, so callers cannot tell
-    ''' whether it ran.
+    ''' Runs sp_movetoarchive on OdbcConnection1. A failure is shown and returns False.
     ''' </summary>
-    Public Sub MoveToArchive()
+    Public Function MoveToArchive() As Boolean
 
         Dim cmdSelect As New OdbcCommand
         Dim strSQL As String
@@ -608,9 +611,11 @@ Partial Public Class mainwindow
         Try
             cmdSelect.ExecuteNonQuery()
         Catch ex As Exception
+            MessageBox.Show("MoveToArchive Execute sp_movetoarchive" & vbCrLf & "MSG: " & ex.Message)
+            Return False
         End Try
-
-    End Sub
+        Return True
+    End Function
 
 
     ''' <summary>
@@ -670,8 +675,8 @@ Partial Public Class mainwindow
         End Try
 
 
-        ' A missing table or a bad row ends the whole loop silently, while a failed insert skips
-        ' only that row.
+        ' A missing table or a bad row ends the whole loop silently, while a failed insert is shown
+        ' and skips only that row.
         Try
             For iCount = 0 To dstCurrentDayRoutesDisplay.Tables(0).Rows.Count - 1
 
@@ -708,6 +713,7 @@ Partial Public Class mainwindow
                     dadMoveToArchive.InsertCommand.ExecuteNonQuery()
                     strSELECTSQL = ""
                 Catch ex As Exception
+                    MessageBox.Show("MoveRoutesToArchive insert RouteArchive" & vbCrLf & "MSG: " & ex.Message)
                 End Try
             Next
 

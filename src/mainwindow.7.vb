@@ -128,16 +128,17 @@ Partial Public Class mainwindow
 
         dadPickupArchive.InsertCommand.CommandText = strSQLInsert
 
-        ' A failed insert is ignored for that row only, and the loop goes on with the next pickup.
+        ' A failed insert is shown for that row only, and the loop goes on with the next pickup.
         Try
                 dadPickupArchive.InsertCommand.ExecuteNonQuery()
                 strSQLInsert = ""
             Catch ex As Exception
+                MessageBox.Show("MovePickupsToArchive insert PickupArchive" & vbCrLf & "MSG: " & ex.Message)
             End Try
         Next
 
     Catch ex As Exception
-     
+      MessageBox.Show("MovePickupsToArchive" & vbCrLf & "MSG: " & ex.Message)
     End Try
 
 
@@ -417,6 +418,7 @@ Partial Public Class mainwindow
     Next
 
     dadCurrentDayRoutesDisplay.SelectCommand.Connection.Close()
+    cnnScreenPositionOS.Dispose()
     j = Nothing
     k = Nothing
     i = Nothing
@@ -496,6 +498,8 @@ Partial Public Class mainwindow
     k = Nothing ' For Release mode only
 
     dadCurrentDayPickups.Dispose()
+    ' Disposing closes the connection also when the fill failed.
+    cnnCommandPickups.Dispose()
     strSQL = Nothing
   End Sub
 #End Region

@@ -282,6 +282,9 @@ Partial Public Class mainwindow
             dadCurrentDayPickupsDisplay.UpdateCommand.ExecuteNonQuery()
         Catch ex
             MessageBox.Show("SaveDispatchState  update set cdpchecked =1,cdpDispatched,USES: CurrentDayPickupID Catch-22 telveria")
+            ' The box and the cached row go back to the state that is still saved.
+            sender.checked = Not sender.checked
+            drCurrentDayPickup("CDPDispatched") = sender.checked
         End Try
 
         AllowRefresh = True
@@ -447,6 +450,8 @@ Partial Public Class mainwindow
 
         ' Do not know the right frmDestinationRoute but need to do the update BEFORE the ShowPickups() call
         ' so we can highlight any boxes that need to since 1 more pickup  is now active in the database
+        ' It stays Nothing when no window shows the route.
+        frmDestinationRoute = Nothing
         For i = 0 To Me.MdiChildren.Length - 1
             ' Substring throws on an MDI child whose title is shorter than two characters. The
             ' Try below covers only the cast.
@@ -485,6 +490,8 @@ Partial Public Class mainwindow
             MessageBox.Show("AddPickup INSERT w/CDPChecked=0 Catch-22 telveria" + vbCrLf + _
                 "MSG: " & vbCrLf & ex.Message + vbCrLf + _
                 "Stack: " + vbCrLf + ex.StackTrace)
+            ' The customer and comment stay in the boxes for another try.
+            Exit Sub
         End Try
 
         strSQL = ""
@@ -495,7 +502,7 @@ Partial Public Class mainwindow
             "', " & CStr(0) & ", '" & strHostname & "', " & CStr(0) & ")"
 
         GetPickups()
-        ShowPickups(frmDestinationRoute.Text.Substring(0, 2), frmDestinationRoute)
+        If frmDestinationRoute IsNot Nothing Then ShowPickups(frmDestinationRoute.Text.Substring(0, 2), frmDestinationRoute)
 
         ' The inputs are cleared only after the redraw, and focus returns to the customer ID
         ' box for the next entry.

@@ -98,6 +98,9 @@ Partial Public Class mainwindow
             adpDupeCheck.SelectCommand.Connection.Close()
         Catch ex As Exception
             MessageBox.Show("check_for_duplicate fill dstDupeCount catch-22 telveria" & ex.Message)
+            ' No count was read, so no duplicate is reported.
+            adpDupeCheck.SelectCommand.Connection.Close()
+            Return 0
         End Try
         ' The single count sits in row 0, column 0 of the first table.
         intDupeCount = dstDupeCount.Tables(0).Rows(0).Item(0)
@@ -227,7 +230,10 @@ Partial Public Class mainwindow
             Console.WriteLine("Results = " & cmdWork.ExecuteNonQuery.ToString)
             objRosslyn.Close() ' Close conection to Rosslyn database
         Catch ex As Exception
-            MessageBox.Show("SaveCustomer runs p_update_customer Catch-22 telveria")
+            MessageBox.Show("SaveCustomer runs p_update_customer Catch-22 telveria" & vbCrLf & "Msg: " & ex.Message)
+            ' Not saved: the entry stays on screen for correction.
+            objRosslyn.Close()
+            Return -1
         End Try
 
         lblCustomerName.Text = strCustName
@@ -235,7 +241,7 @@ Partial Public Class mainwindow
         HideCustomerDetails()
         GetCustomers()
         cmdWork.Dispose()
-        ' -1 means a check stopped the save, and 0 is returned once the save has been attempted.
+        ' -1 means a check or the database stopped the save, and 0 is returned once it is saved.
         Return 0
     End Function
 

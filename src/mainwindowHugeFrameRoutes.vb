@@ -186,7 +186,8 @@ Partial Public Class mainwindow
         Try
             dadDriverMessageID.Fill(dstDriverMessageID)
         Catch ex As Exception
-            MessageBox.Show("SaveDriverMessage Fill(dstGetSyncID) Catch-22 jqd")
+            MessageBox.Show("SaveDriverMessage Fill(dstGetSyncID) Catch-22 jqd" & vbCrLf & "MSG: " & ex.Message)
+            Exit Sub
         End Try
         ' If no route has that ID, Rows(0) throws here, outside the Try. The update below uses the
         ' ID as read back from the table.
@@ -249,7 +250,11 @@ Partial Public Class mainwindow
         Try
             dadCurrentDayRoutesDisplay.UpdateCommand.ExecuteNonQuery()
         Catch ex As Exception
-            MessageBox.Show("mainwindow.SaveDriverMessage() Update SaveDriverMessage set CDPChecked=0 Catch-22 jqd")
+            MessageBox.Show("mainwindow.SaveDriverMessage() Update SaveDriverMessage set CDPChecked=0 Catch-22 jqd" & vbCrLf & "MSG: " & ex.Message)
+            ' Not saved: leaving the field asks again.
+            blnDriverMessageTextChanged = True
+            blnDriverMessageSaved = False
+            Exit Sub
         End Try
 
         DriverMessage.BackColor = SystemColors.Control

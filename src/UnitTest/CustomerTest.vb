@@ -28,8 +28,21 @@ Namespace UnitTest
             mw.txtCustomerID_KeyDown(mw.txtCustomerID, Enter)
         End Sub
 
+        ''' <summary>Fills in Add New Customer's form, the city included.</summary>
+        Private Sub FillIn(ByVal frmNew As frmCustomer, ByVal strCustomerID As String, ByVal strName As String, ByVal strRouteID As String)
+            frmNew.txtCustomerID.Text = strCustomerID
+            frmNew.txtCustomerName.Text = strName
+            frmNew.txtCity.Text = "Capital City"
+            frmNew.txtDefaultRouteID.Text = strRouteID
+        End Sub
+
         <Test()> Public Sub TestGetCustomerByID()
+            Execute("insert into CUSTOMER (CustomerID, CustomerName, City, DefaultRouteID) values ('PAD   ', 'Pad Inc', 'Padstow', '01')")
             mw = StartMainWindow()
+            ' An ID stored with spaces behind it is found by the ID without them, details included.
+            LookUp("PAD")
+            Assert.AreEqual("Pad Inc", mw.lblCustomerName.Text)
+            Assert.AreEqual("Padstow", mw.txtCity.Text)
             LookUp("ACME")
             Assert.AreEqual("Acme Corp", mw.lblCustomerName.Text)
             Assert.AreEqual("Springfield", mw.lblCustomerCity.Text)
@@ -38,6 +51,10 @@ Namespace UnitTest
             ' ACME is the first row of the list, and a found customer opens its details with ">>".
             Assert.IsTrue(mw.btnCustomerDetails.Enabled)
             Assert.IsFalse(mw.pnlCustomerList.Visible)
+            ' The typed ID is matched as it is typed: "AC.E" is no customer, so the list opens.
+            LookUp("AC.E")
+            Assert.AreEqual("", mw.lblCustomerName.Text)
+            Assert.IsTrue(mw.pnlCustomerList.Visible)
         End Sub
 
         <Test()> Public Sub TestGetCustomerFromList()
@@ -58,10 +75,25 @@ Namespace UnitTest
             mw.btnCancel.PerformClick()
             Assert.IsFalse(mw.pnlCustomerList.Visible)
             Assert.IsFalse(mainwindow.blnWindowOpen)
+
+            ' With no customers yet, a double click on the empty list changes nothing.
+            Execute("delete from CUSTOMER")
+            mw = StartMainWindow()
+            LookUp("X")
+            Raise(mw, "lstCustomers_DoubleClick", mw.lstCustomers, EventArgs.Empty)
+            Assert.IsTrue(mw.pnlCustomerList.Visible)
+            Assert.AreEqual("", mw.lblCustomerName.Text)
         End Sub
 
         <Test()> Public Sub TestAddPickup()
             mw = StartDay()
+            ' A route that no window shows gets the pickup, and the boxes are cleared for the next.
+            LookUp("ACME")
+            mw.txtDefaultRouteID.Text = "09"
+            mw.txtComment.Text = "elsewhere"
+            mw.txtComment_KeyDown(mw.txtComment, Enter)
+            Assert.AreEqual("09", Scalar("select CDPDefaultRouteID from CurrentDayPickups where CDPComment = 'elsewhere'"))
+            Assert.AreEqual("", mw.txtCustomerID.Text)
             LookUp("ACME")
             mw.txtComment.Text = "rush"
             mw.txtComment_KeyDown(mw.txtComment, Enter)
@@ -76,10 +108,7 @@ Namespace UnitTest
             mw = StartMainWindow()
             mw.mnuAddNewCustomer.PerformClick()
             Dim frmNew As frmCustomer = Child(Of frmCustomer)(mw)
-            frmNew.txtCustomerID.Text = "GAMMA"
-            frmNew.txtCustomerName.Text = "Gamma Inc"
-            frmNew.txtCity.Text = "Capital City"
-            frmNew.txtDefaultRouteID.Text = "03"
+            FillIn(frmNew, "GAMMA", "Gamma Inc", "03")
             Raise(frmNew, "txtDefaultRouteID_Leave", frmNew.txtDefaultRouteID, EventArgs.Empty)
             Assert.AreEqual("Midtown", frmNew.txtDefaultRouteName.Text)
             Assert.AreEqual("", frmNew.txtDefaultDriverID.Text)
@@ -89,6 +118,31 @@ Namespace UnitTest
             Assert.IsNull(Child(Of frmCustomer)(mw))
             LookUp("GAMMA")
             Assert.AreEqual("Gamma Inc", mw.lblCustomerName.Text)
+        End Sub
+
+        <Test()> Public Sub TestAddNewCustomerRefused()
+            mw = StartMainWindow()
+            mw.mnuAddNewCustomer.PerformClick()
+            Dim frmNew As frmCustomer = Child(Of frmCustomer)(mw)
+            FillIn(frmNew, "ACME", "Acme Two", "01")
+            ' A typed ID in use is refused with a message before anything is saved.
+            Raise(frmNew, "txtCustomerID_KeyDown", frmNew.txtCustomerID, New KeyEventArgs(Keys.E))
+            Dim fnCaptions As Func(Of String) = AnswerMessageBoxes(DialogResult.OK)
+            frmNew.btnSaveAndClose.PerformClick()
+            Assert.AreEqual(1, fnCaptions().Split("|"c).Length - 1)
+            Assert.AreSame(frmNew, Child(Of frmCustomer)(mw))
+            ' An ID put in without a key, as by pasting, is refused by the database: the message
+            ' shows and the form stays open with the entry.
+            frmNew = New frmCustomer
+            frmNew.MdiParent = mw
+            frmNew.Show()
+            FillIn(frmNew, "ACME", "Acme Two", "01")
+            fnCaptions = AnswerMessageBoxes(DialogResult.OK)
+            frmNew.btnSaveAndClose.PerformClick()
+            Assert.AreEqual("|", fnCaptions())
+            Assert.IsFalse(frmNew.IsDisposed)
+            Assert.AreEqual("Acme Two", frmNew.txtCustomerName.Text)
+            Assert.AreEqual("Acme Corp", Scalar("select string_agg(CustomerName, ',') from CUSTOMER where CustomerID = 'ACME'"))
         End Sub
 
         <Test()> Public Sub TestSaveCustomerInfo()

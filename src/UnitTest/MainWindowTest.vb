@@ -36,6 +36,24 @@ Namespace UnitTest
             ' With no day in CurrentDayRoutes nothing opens and Default Routes is the way in.
             Assert.AreEqual(0, mw.MdiChildren.Length)
             Assert.IsTrue(mw.mnuDefaultRoutes.Enabled)
+            ' The messages timer runs on its own thread; the status bar changes on its own.
+            Assert.IsFalse(ChangedOffItsThread(mw.sbarMain,
+                Sub()
+                    mainwindow.strSystemMessage = "Getting customers..."
+                    mw.CheckSystemMessages()
+                End Sub))
+        End Sub
+
+        <Test()> Public Sub TestCloseCancelled()
+            ' A day that End of Day has not cleared: closing asks, and Cancel keeps the window.
+            mw = StartMainWindow()
+            mw.mnuEndOfDay.Enabled = False
+            mainwindow.blnCDPPopulated = True
+            Dim fnCaptions As Func(Of String) = AnswerMessageBoxes(DialogResult.Cancel)
+            mw.Close()
+            Assert.AreEqual("Current Day Data Found|", fnCaptions())
+            Assert.IsFalse(mw.IsDisposed)
+            Assert.IsTrue(mw.Visible)
         End Sub
 
         <Test()> Public Sub TestMissingIniFile()

@@ -57,13 +57,14 @@ Namespace UnitTest
 
     <Test()> Public Sub TestCheckRoutes()
         mwa = StartDay()
-        mwb = StartMainWindow(mwb)
+        mwb = StartMainWindow()
         mainwindow.strHostname = "TestA"
         Dim txtMessage As TextBox = Child(Of frmRoute)(mwa, "02").txtDriverMessage
         txtMessage.Text = "Back by 5"
         mwa.hfrmRoute_txtDriverMessage_KeyDown(txtMessage, Enter)
         mainwindow.strHostname = "TestB"
-        mwb.CheckRoutes()
+        ' The timer runs the check on its own thread; the window's controls change on theirs.
+        Assert.IsFalse(ChangedOffItsThread(Child(Of frmRoute)(mwb, "02").Controls(0), AddressOf mwb.CheckRoutes))
         Assert.AreEqual("Back by 5", Child(Of frmRoute)(mwb, "02").Controls(0).Text)
         Assert.AreEqual("Jones", Child(Of frmRoute)(mwb, "02").Controls(3).Text)
         Assert.AreEqual(1, Scalar("select CDRChecked from CurrentDayRoutes where CDRRouteID = '02'"))

@@ -142,12 +142,25 @@ Namespace UnitTest
             Dim frmEdit As frmRouteEdit = Child(Of frmRouteEdit)(mw)
             Assert.AreEqual("Uptown", frmEdit.txtRouteName.Text)
             Assert.AreEqual("D2", frmEdit.cboDefaultDriver.SelectedValue)
-            frmEdit.txtDriverMessage.Text = "Gate code 42"
+            frmEdit.txtDriverMessage.Text = "Gate code 42, don't block"
             frmEdit.cboDefaultDriver.SelectedValue = "D1"
             frmEdit.btnSave.PerformClick()
-            Assert.AreEqual("Uptown|D1|Gate code 42", FirstRow("select RouteName, DefaultDriverID, DriverMessage from ROUTE2 where RouteID = '02'"))
+            Assert.AreEqual("Uptown|D1|Gate code 42, don't block", FirstRow("select RouteName, DefaultDriverID, DriverMessage from ROUTE2 where RouteID = '02'"))
             Assert.IsNull(Child(Of frmRouteEdit)(mw))
             Assert.IsFalse(mainwindow.blnWindowOpen)
+
+            ' Another station changed the route since the form opened: the save is refused with a
+            ' message, and the form stays open with the edit.
+            mw.mnuRefresh_EditRoute.PerformClick()
+            frmEdit = Child(Of frmRouteEdit)(mw)
+            Execute("update ROUTE2 set DriverMessage = 'From B' where RouteID = '02'")
+            frmEdit.txtDriverMessage.Text = "From A"
+            Dim fnCaptions As Func(Of String) = AnswerMessageBoxes(DialogResult.OK)
+            frmEdit.btnSave.PerformClick()
+            Assert.AreEqual("|", fnCaptions())
+            Assert.AreSame(frmEdit, Child(Of frmRouteEdit)(mw))
+            Assert.AreEqual("From A", frmEdit.txtDriverMessage.Text)
+            Assert.AreEqual("From B", Scalar("select DriverMessage from ROUTE2 where RouteID = '02'"))
         End Sub
 
     End Class

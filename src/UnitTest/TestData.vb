@@ -27,6 +27,7 @@ Namespace UnitTest
             mainwindow.blnWindowOpen = False
             mainwindow.blnCDPPopulated = False
             mainwindow.blnCDRPopulated = False
+            mainwindow.frmDestinationRoute = New Form
         End Sub
 
         Public Sub Execute(ByVal ParamArray arrSql() As String)
@@ -117,6 +118,36 @@ Namespace UnitTest
         End Sub
 
         Public ReadOnly Enter As New KeyEventArgs(Keys.Enter)
+
+        ''' <summary>
+        ''' Runs a check as the program's timers do, on another thread, while this thread, the one
+        ''' that made the windows, handles their messages, and tells whether the check changed the
+        ''' text of ctlWatched from another thread than this. An exception in the check is thrown
+        ''' here.
+        ''' </summary>
+        Public Function ChangedOffItsThread(ByVal ctlWatched As Control, ByVal subCheck As Action) As Boolean
+            Dim thdOwn As Thread = Thread.CurrentThread
+            Dim blnOffItsThread As Boolean = False
+            Dim hdlChanged As EventHandler = Sub() blnOffItsThread = blnOffItsThread OrElse Thread.CurrentThread IsNot thdOwn
+            Dim exCheck As Exception = Nothing
+            Dim thdCheck As New Thread(
+                Sub()
+                    Try
+                        subCheck()
+                    Catch ex As Exception
+                        exCheck = ex
+                    End Try
+                End Sub)
+            AddHandler ctlWatched.TextChanged, hdlChanged
+            thdCheck.Start()
+            While thdCheck.IsAlive
+                Application.DoEvents()
+            End While
+            Application.DoEvents()
+            RemoveHandler ctlWatched.TextChanged, hdlChanged
+            If exCheck IsNot Nothing Then Throw New Exception("on the timer's thread", exCheck)
+            Return blnOffItsThread
+        End Function
 
         ''' <summary>
         ''' Answers the next message boxes in turn with arrAnswers, from another thread, so that no

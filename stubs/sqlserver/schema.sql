@@ -11,7 +11,7 @@ create table DRIVER (
 create table ROUTE2 (
   RouteID varchar(2) primary key,
   RouteName varchar(20),
-  DefaultDriverID varchar(4) not null default '',
+  DefaultDriverID varchar(4),
   DriverMessage varchar(100),
   RouteSyncID varchar(50)
 );
