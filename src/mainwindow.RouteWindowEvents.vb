@@ -15,9 +15,9 @@ Partial Public Class mainwindow
     Inherits System.Windows.Forms.Form
 
 
-    ' Shared Save HugeFrame
+    ' Shared Save Route Window
 
-#Region " HugeFrame Note "
+#Region " Route Window Note "
     ' when a key is pressed in a field
     Public Sub txtNote_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         ' KeyValue 13 is Enter. The flags are cleared before saving so the Leave that follows does

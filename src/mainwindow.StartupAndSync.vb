@@ -1,5 +1,6 @@
 Imports System.Data.Odbc
 Imports Nini.Ini
+Imports System.Timers
 
 Partial Public Class mainwindow
     Inherits System.Windows.Forms.Form
