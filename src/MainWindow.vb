@@ -90,8 +90,8 @@ Partial Public Class mainwindow
     Friend WithEvents daptPickups As OdbcDataAdapter
     Friend WithEvents MainMenu1 As MainMenu
     Friend WithEvents daptCurrentDayPickupsByRoute As OdbcDataAdapter
-    Friend WithEvents MenuItem4 As MenuItem
-    Friend WithEvents MenuItem5 As MenuItem
+    Friend WithEvents mnuUtilities As MenuItem
+    Friend WithEvents mnuWindow As MenuItem
     Friend WithEvents mnuExit As MenuItem
     Friend WithEvents DsDailyRoutes1 As ObsaRex.dsDailyRoutes
     Friend WithEvents OdbcSelectCommand2 As OdbcCommand
@@ -106,7 +106,7 @@ Partial Public Class mainwindow
     Friend WithEvents mnuAddRoute As MenuItem
     Friend WithEvents btnCustomerDetails As System.Windows.Forms.Button
     Friend WithEvents pnlCustomerDetails As System.Windows.Forms.Panel
-    Friend WithEvents munDispatch As MenuItem
+    Friend WithEvents mnuDispatch As MenuItem
     Friend WithEvents txtAddress1 As System.Windows.Forms.TextBox
     Friend WithEvents mnuSaveWindowPositions As MenuItem
     Friend WithEvents mnuEmptyArchive As MenuItem

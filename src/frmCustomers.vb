@@ -139,41 +139,41 @@ Partial Public Class frmCustomer
         Dim aCmdInsertCustomer As OdbcCommand
         Dim aDptrInsertCustomer As OdbcDataAdapter
 
-        Dim strReplacePrimeCharCustomerName As String
+        Dim strCustomerName As String
         If IsDBNull(txtCustomerName.Text) Then
-            strReplacePrimeCharCustomerName = ""
+            strCustomerName = ""
         Else
-            strReplacePrimeCharCustomerName = txtCustomerName.Text
+            strCustomerName = txtCustomerName.Text
         End If
-        Dim strReplacePrimeCharAddress1 As String
+        Dim strAddress1 As String
         If IsDBNull(txtAddress1.Text) Then
-            strReplacePrimeCharAddress1 = ""
+            strAddress1 = ""
         Else
-            strReplacePrimeCharAddress1 = txtAddress1.Text
+            strAddress1 = txtAddress1.Text
         End If
-        Dim strReplacePrimeCharAddress2 As String
+        Dim strAddress2 As String
         If IsDBNull(txtAddress2.Text) Then
-            strReplacePrimeCharAddress2 = ""
+            strAddress2 = ""
         Else
-            strReplacePrimeCharAddress2 = txtAddress2.Text
+            strAddress2 = txtAddress2.Text
         End If
-        Dim strReplacePrimeCharContact As String
+        Dim strContact As String
         If IsDBNull(txtContact.Text) Then
-            strReplacePrimeCharContact = ""
+            strContact = ""
         Else
-            strReplacePrimeCharContact = txtContact.Text
+            strContact = txtContact.Text
         End If
-        Dim strReplacePrimeCharClosingTime As String
+        Dim strClosingTime As String
         If IsDBNull(txtClosingTime.Text) Then
-            strReplacePrimeCharClosingTime = ""
+            strClosingTime = ""
         Else
-            strReplacePrimeCharClosingTime = txtClosingTime.Text
+            strClosingTime = txtClosingTime.Text
         End If
-        Dim strReplacePrimeCharComment As String
+        Dim strComment As String
         If IsDBNull(txtComment.Text) Then
-            strReplacePrimeCharComment = ""
+            strComment = ""
         Else
-            strReplacePrimeCharComment = txtComment.Text
+            strComment = txtComment.Text
         End If
         ' This makes the later Fill of the shared list add the table's primary key.
         mainwindow.dadGetCustomerList.MissingSchemaAction = MissingSchemaAction.AddWithKey
@@ -208,15 +208,15 @@ Partial Public Class frmCustomer
             ' ODBC binds the ? markers by position and ignores parameter names, so these
             ' AddWithValue calls must stay in the same order as the markers in the UPDATE text.
             ' CustomerSyncID has to remain last because it feeds the WHERE clause.
-            aCmdUpdateCustomer.Parameters.AddWithValue("CustomerName", strReplacePrimeCharCustomerName)
-            aCmdUpdateCustomer.Parameters.AddWithValue("Address1", strReplacePrimeCharAddress1)
-            aCmdUpdateCustomer.Parameters.AddWithValue("Address2", strReplacePrimeCharAddress2)
+            aCmdUpdateCustomer.Parameters.AddWithValue("CustomerName", strCustomerName)
+            aCmdUpdateCustomer.Parameters.AddWithValue("Address1", strAddress1)
+            aCmdUpdateCustomer.Parameters.AddWithValue("Address2", strAddress2)
             aCmdUpdateCustomer.Parameters.AddWithValue("City", txtCity.Text)
             aCmdUpdateCustomer.Parameters.AddWithValue("State", txtState.Text)
             aCmdUpdateCustomer.Parameters.AddWithValue("Phone", txtPhone.Text)
-            aCmdUpdateCustomer.Parameters.AddWithValue("Contact", strReplacePrimeCharContact)
-            aCmdUpdateCustomer.Parameters.AddWithValue("ClosingTime", strReplacePrimeCharClosingTime)
-            aCmdUpdateCustomer.Parameters.AddWithValue("Comment", strReplacePrimeCharComment)
+            aCmdUpdateCustomer.Parameters.AddWithValue("Contact", strContact)
+            aCmdUpdateCustomer.Parameters.AddWithValue("ClosingTime", strClosingTime)
+            aCmdUpdateCustomer.Parameters.AddWithValue("Comment", strComment)
             aCmdUpdateCustomer.Parameters.AddWithValue("DefaultRouteID", txtDefaultRouteID.Text)
             ' A sync ID of Nothing is sent as an empty string.
             aCmdUpdateCustomer.Parameters.AddWithValue("CustomerSyncID", If(strCustomerSyncID, ""))
@@ -274,15 +274,15 @@ Partial Public Class frmCustomer
             ' As with the UPDATE, ODBC binds by position, so these twelve parameters must follow
             ' the column list order, with CustomerID first and CustomerSyncID last.
             aCmdInsertCustomer.Parameters.AddWithValue("CustomerID", txtCustomerID.Text)
-            aCmdInsertCustomer.Parameters.AddWithValue("CustomerName", strReplacePrimeCharCustomerName)
-            aCmdInsertCustomer.Parameters.AddWithValue("Address1", strReplacePrimeCharAddress1)
-            aCmdInsertCustomer.Parameters.AddWithValue("Address2", strReplacePrimeCharAddress2)
+            aCmdInsertCustomer.Parameters.AddWithValue("CustomerName", strCustomerName)
+            aCmdInsertCustomer.Parameters.AddWithValue("Address1", strAddress1)
+            aCmdInsertCustomer.Parameters.AddWithValue("Address2", strAddress2)
             aCmdInsertCustomer.Parameters.AddWithValue("City", txtCity.Text)
             aCmdInsertCustomer.Parameters.AddWithValue("State", txtState.Text)
             aCmdInsertCustomer.Parameters.AddWithValue("Phone", txtPhone.Text)
-            aCmdInsertCustomer.Parameters.AddWithValue("Contact", strReplacePrimeCharContact)
-            aCmdInsertCustomer.Parameters.AddWithValue("ClosingTime", strReplacePrimeCharClosingTime)
-            aCmdInsertCustomer.Parameters.AddWithValue("Comment", strReplacePrimeCharComment)
+            aCmdInsertCustomer.Parameters.AddWithValue("Contact", strContact)
+            aCmdInsertCustomer.Parameters.AddWithValue("ClosingTime", strClosingTime)
+            aCmdInsertCustomer.Parameters.AddWithValue("Comment", strComment)
             aCmdInsertCustomer.Parameters.AddWithValue("DefaultRouteID", txtDefaultRouteID.Text)
             aCmdInsertCustomer.Parameters.AddWithValue("CustomerSyncID", If(strCustomerSyncID, ""))
             mainwindow.dadGetCustomerList.InsertCommand = aCmdInsertCustomer
@@ -305,12 +305,12 @@ Partial Public Class frmCustomer
 
         aCmdSaveCustomer = Nothing
 
-        strReplacePrimeCharCustomerName = Nothing
-        strReplacePrimeCharAddress1 = Nothing
-        strReplacePrimeCharAddress2 = Nothing
-        strReplacePrimeCharContact = Nothing
-        strReplacePrimeCharClosingTime = Nothing
-        strReplacePrimeCharComment = Nothing
+        strCustomerName = Nothing
+        strAddress1 = Nothing
+        strAddress2 = Nothing
+        strContact = Nothing
+        strClosingTime = Nothing
+        strComment = Nothing
 
     End Sub
 #End Region

@@ -56,7 +56,7 @@ Public Class frmDeleteDrivers
   Private Sub DeleteDrivers()
     'Add DriverSyncIDs to a delete command and use the selection commands to get them.
 
-    Dim strCurrentDriverSyncID As String
+    Dim strDeleteSQL As String
     Dim inti As Integer
     Dim dadDeleteDrivers As New System.Data.Odbc.OdbcDataAdapter
     Dim cmdDeleteDrivers As New System.Data.Odbc.OdbcCommand
@@ -70,11 +70,11 @@ Public Class frmDeleteDrivers
 
     For inti = 0 To clstDrivers.Items.Count - 1 ' Loop through the items.
       If clstDrivers.GetItemChecked(inti) Then
-        strCurrentDriverSyncID = "delete from DRIVER where DriverSyncID = ?"
+        strDeleteSQL = "delete from DRIVER where DriverSyncID = ?"
         ' Selecting the item is how its DriverSyncID is read through SelectedValue, so the list's
         ' selection moves to each checked driver.
         clstDrivers.SelectedIndex = inti
-        dadDeleteDrivers.DeleteCommand.CommandText = strCurrentDriverSyncID
+        dadDeleteDrivers.DeleteCommand.CommandText = strDeleteSQL
         ' ODBC parameters are positional, so the one ? gets the single parameter left after
         ' clearing.
         dadDeleteDrivers.DeleteCommand.Parameters.Clear()
@@ -92,7 +92,7 @@ Public Class frmDeleteDrivers
           MsgBox("The driver " & clstDrivers.Text & " was not deleted." & vbLf & ex.Message)
         End Try
       End If
-      strCurrentDriverSyncID = ""
+      strDeleteSQL = ""
     Next
 
 

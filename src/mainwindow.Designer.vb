@@ -15,7 +15,7 @@ Partial Public Class mainwindow
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.MainMenu1 = New System.Windows.Forms.MainMenu
-        Me.munDispatch = New System.Windows.Forms.MenuItem
+        Me.mnuDispatch = New System.Windows.Forms.MenuItem
         Me.mnuDefaultRoutes = New System.Windows.Forms.MenuItem
         Me.mnuStartOfDay = New System.Windows.Forms.MenuItem
         Me.mnuEditRoutes = New System.Windows.Forms.MenuItem
@@ -25,7 +25,7 @@ Partial Public Class mainwindow
         Me.mnuEndOfDay = New System.Windows.Forms.MenuItem
         Me.mnuCloseRoutes = New System.Windows.Forms.MenuItem
         Me.mnuExit = New System.Windows.Forms.MenuItem
-        Me.MenuItem4 = New System.Windows.Forms.MenuItem
+        Me.mnuUtilities = New System.Windows.Forms.MenuItem
         Me.mnuSaveWindowPositions = New System.Windows.Forms.MenuItem
         Me.mnuAddDailyPickup = New System.Windows.Forms.MenuItem
         Me.mnuAddDriver = New System.Windows.Forms.MenuItem
@@ -38,7 +38,7 @@ Partial Public Class mainwindow
         Me.mnuGetData = New System.Windows.Forms.MenuItem
         Me.mnuEditCustomers = New System.Windows.Forms.MenuItem
         Me.mnuShowHideMessages = New System.Windows.Forms.MenuItem
-        Me.MenuItem5 = New System.Windows.Forms.MenuItem
+        Me.mnuWindow = New System.Windows.Forms.MenuItem
         Me.OdbcConnection1 = New System.Data.Odbc.OdbcConnection
         Me.pnlAddPickup = New System.Windows.Forms.Panel
         Me.lblCustomerCity = New System.Windows.Forms.Label
@@ -116,13 +116,13 @@ Partial Public Class mainwindow
         '
         'MainMenu1
         '
-        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.munDispatch, Me.MenuItem4, Me.MenuItem5})
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuDispatch, Me.mnuUtilities, Me.mnuWindow})
         '
-        'munDispatch
+        'mnuDispatch
         '
-        Me.munDispatch.Index = 0
-        Me.munDispatch.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuDefaultRoutes, Me.mnuStartOfDay, Me.mnuEditRoutes, Me.mnuAddNewCustomer, Me.mnuAddOneTimePickup, Me.mnuAddRoute, Me.mnuEndOfDay, Me.mnuCloseRoutes, Me.mnuExit})
-        Me.munDispatch.Text = "&Dispatch"
+        Me.mnuDispatch.Index = 0
+        Me.mnuDispatch.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuDefaultRoutes, Me.mnuStartOfDay, Me.mnuEditRoutes, Me.mnuAddNewCustomer, Me.mnuAddOneTimePickup, Me.mnuAddRoute, Me.mnuEndOfDay, Me.mnuCloseRoutes, Me.mnuExit})
+        Me.mnuDispatch.Text = "&Dispatch"
         '
         'mnuDefaultRoutes
         '
@@ -180,11 +180,11 @@ Partial Public Class mainwindow
         Me.mnuExit.Index = 8
         Me.mnuExit.Text = "E&xit"
         '
-        'MenuItem4
+        'mnuUtilities
         '
-        Me.MenuItem4.Index = 1
-        Me.MenuItem4.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuSaveWindowPositions, Me.mnuAddDailyPickup, Me.mnuAddDriver, Me.mnuDeleteDrivers, Me.mnuSetDispatchDate, Me.mnuEmptyArchive, Me.mnuCleanUpDatabase, Me.mnuSelectDataSource, Me.mnuRefreshRoutes, Me.mnuGetData, Me.mnuEditCustomers, Me.mnuShowHideMessages})
-        Me.MenuItem4.Text = "&Utilities"
+        Me.mnuUtilities.Index = 1
+        Me.mnuUtilities.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuSaveWindowPositions, Me.mnuAddDailyPickup, Me.mnuAddDriver, Me.mnuDeleteDrivers, Me.mnuSetDispatchDate, Me.mnuEmptyArchive, Me.mnuCleanUpDatabase, Me.mnuSelectDataSource, Me.mnuRefreshRoutes, Me.mnuGetData, Me.mnuEditCustomers, Me.mnuShowHideMessages})
+        Me.mnuUtilities.Text = "&Utilities"
         '
         'mnuSaveWindowPositions
         '
@@ -259,11 +259,11 @@ Partial Public Class mainwindow
         Me.mnuShowHideMessages.Text = "Show/Hide Messages"
         Me.mnuShowHideMessages.Visible = False
         '
-        'MenuItem5
+        'mnuWindow
         '
-        Me.MenuItem5.Index = 2
-        Me.MenuItem5.MdiList = True
-        Me.MenuItem5.Text = "&Window"
+        Me.mnuWindow.Index = 2
+        Me.mnuWindow.MdiList = True
+        Me.mnuWindow.Text = "&Window"
         '
         'OdbcConnection1
         '

@@ -711,35 +711,35 @@ Partial Public Class mainwindow
         'by INDEX (integer) not by ordWHATEVER ALSO an integer
         'so - we search the dataset's tables(0) datarow's collection
         'for a match to the accessed record's customerID and exit on first match
-        Dim K2 As Integer = 0
-        ' StrTemp2 stays Nothing unless some row's CustomerID equals the selected value, and then
-        ' there is nothing to fill in.
-        Dim StrTemp2 As String
-        For K2 = 0 To dstGetCustomerList.Tables(0).Rows.Count - 1
+        Dim intRow As Integer = 0
+        ' strNameAndCity stays Nothing unless some row's CustomerID equals the selected value, and
+        ' then there is nothing to fill in.
+        Dim strNameAndCity As String
+        For intRow = 0 To dstGetCustomerList.Tables(0).Rows.Count - 1
             Try
                 ' An exception on one row only shows the message, and the loop moves on to the
                 ' next row.
-                If sender.selectedvalue = dstGetCustomerList.Tables(0).Rows(K2).Item("CustomerID") Then
+                If sender.selectedvalue = dstGetCustomerList.Tables(0).Rows(intRow).Item("CustomerID") Then
 
-                    StrTemp2 = CType(dstGetCustomerList.Tables(0).Rows(K2)("CustomerNameAndCity"), String)
+                    strNameAndCity = CType(dstGetCustomerList.Tables(0).Rows(intRow)("CustomerNameAndCity"), String)
                     Exit For
                 End If
             Catch e0 As Exception
                 MessageBox.Show("lstCustomers_DoubleClick() CustomerNameAndCity Catch-22 xyz")
             End Try
         Next
-        If StrTemp2 Is Nothing Then Exit Sub
+        If strNameAndCity Is Nothing Then Exit Sub
 
         ' The ID comes straight from the list's SelectedValue, not from the matched row.
         txtCustomerID.Text = CType(sender.selectedvalue, String)
-        Dim intTemp As Integer
+        Dim intAtSign As Integer
         ' The name starts at index 11 and ends two characters before the '@'; the city starts two
         ' characters after it. Example: with '@' at index 20, the name is the 8 characters at
         ' 11..18 and the city starts at index 22. An '@' before index 12, or none at all (IndexOf
         ' gives -1), makes Substring throw.
-        intTemp = StrTemp2.IndexOf("@")
-        lblCustomerName.Text = StrTemp2.Substring(11, intTemp - 1 - 11)
-        lblCustomerCity.Text = StrTemp2.Substring(intTemp + 2)
+        intAtSign = strNameAndCity.IndexOf("@")
+        lblCustomerName.Text = strNameAndCity.Substring(11, intAtSign - 1 - 11)
+        lblCustomerCity.Text = strNameAndCity.Substring(intAtSign + 2)
 
         'sometimes temp is @ NOTHING @
         'so the name becomes "NOTHING"
@@ -757,9 +757,9 @@ Partial Public Class mainwindow
         blnWindowOpen = False
 
         txtComment.Focus()
-        StrTemp2 = Nothing
-        intTemp = 0
-        K2 = 0
+        strNameAndCity = Nothing
+        intAtSign = 0
+        intRow = 0
     End Sub
 
 

@@ -160,8 +160,8 @@ Partial Public Class mainwindow
         Dim dstDriverMessageID As DataSet
         Dim intIndex As Integer
         Dim intIndexOf As Integer
-        Dim intSyncID As Integer
-        Dim strSyncID As String
+        Dim intCurrentDayRouteID As Integer
+        Dim strCurrentDayRouteID As String
         Dim strSQL As String
         Dim strDriverMessage As String
         Dim strUpdateSQL As String
@@ -171,14 +171,14 @@ Partial Public Class mainwindow
         ' "txtDriverMessage_42": IndexOf gives 16, so Substring(17) is "42" and the ID is 42. A
         ' name with no underscore, or with text after the number, makes CType throw.
         intIndexOf = DriverMessage.name.IndexOf("_") + 1
-        strSyncID = DriverMessage.name.substring(intIndexOf)
-        intSyncID = CType(strSyncID, Integer)
+        strCurrentDayRouteID = DriverMessage.name.substring(intIndexOf)
+        intCurrentDayRouteID = CType(strCurrentDayRouteID, Integer)
 
         odcDriverMessageID = New OdbcCommand()
         odcDriverMessageID.Connection = OdbcConnection1
         strSQL = "SELECT CurrentDayRouteID "
         strSQL = strSQL + "FROM CurrentDayRoutes "
-        strSQL = strSQL + "WHERE CurrentDayRouteID = " + CType(intSyncID, String)
+        strSQL = strSQL + "WHERE CurrentDayRouteID = " + CType(intCurrentDayRouteID, String)
         odcDriverMessageID.CommandText = strSQL
         dadDriverMessageID = New OdbcDataAdapter()
         dstDriverMessageID = New DataSet()
@@ -191,7 +191,7 @@ Partial Public Class mainwindow
         End Try
         ' If no route has that ID, Rows(0) throws here, outside the Try. The update below uses the
         ' ID as read back from the table.
-        intSyncID = dstDriverMessageID.Tables(0).Rows(0).Item("CurrentDayRouteID")
+        intCurrentDayRouteID = dstDriverMessageID.Tables(0).Rows(0).Item("CurrentDayRouteID")
         dstDriverMessageID.Dispose()
         dstDriverMessageID = Nothing
         dadDriverMessageID.Dispose()
@@ -224,7 +224,7 @@ Partial Public Class mainwindow
         ' Now() is turned into text with the machine's regional date format and sent inside
         ' quotes.
         strUpdateSQL = strUpdateSQL + ", CDREditedTime= '" + CType(Now(), String) + "'"
-        strUpdateSQL = strUpdateSQL + " where CurrentDayRouteID = " & intSyncID
+        strUpdateSQL = strUpdateSQL + " where CurrentDayRouteID = " & intCurrentDayRouteID
 
         Dim odcCurrentDayRoutesDisplay As New OdbcCommand
         Dim dadDriverMessageUpdate As New OdbcDataAdapter
@@ -265,8 +265,8 @@ Partial Public Class mainwindow
 
         intIndex = Nothing
         intIndexOf = Nothing
-        strSyncID = Nothing
-        intSyncID = Nothing
+        strCurrentDayRouteID = Nothing
+        intCurrentDayRouteID = Nothing
         strUpdateSQL = Nothing
         odcCurrentDayRoutesDisplay.Dispose()
         odcCurrentDayRoutesDisplay = Nothing

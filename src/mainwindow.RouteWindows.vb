@@ -17,7 +17,7 @@ Partial Public Class mainwindow
     Const PickupArchiveTable As String = "PickupArchive"
     Dim strSQL As String
     Dim strSQLInsert As String
-    Dim cnnShopImport As OdbcConnection
+    Dim cnnPickupArchive As OdbcConnection
     Dim dadPickupArchive As OdbcDataAdapter
     Dim dstPickupArchive As DataSet
     Dim OdbcCmd As OdbcCommand
@@ -25,20 +25,20 @@ Partial Public Class mainwindow
     Dim x As Integer
 
     strSQL = "select * from PickupArchive"
-    cnnShopImport = New OdbcConnection(OdbcConnection1.ConnectionString)
-    dadPickupArchive = New OdbcDataAdapter(strSQL, cnnShopImport)
+    cnnPickupArchive = New OdbcConnection(OdbcConnection1.ConnectionString)
+    dadPickupArchive = New OdbcDataAdapter(strSQL, cnnPickupArchive)
     dstPickupArchive = New DataSet(PickupArchiveTable)
     dadPickupArchive.Fill(dstPickupArchive, PickupArchiveTable)
     dadPickupArchive.FillSchema(dstPickupArchive, SchemaType.Mapped, PickupArchiveTable)
     dadPickupArchive.MissingSchemaAction = MissingSchemaAction.AddWithKey
     OdbcCmd = New OdbcCommand
     dadPickupArchive.InsertCommand = OdbcCmd
-    dadPickupArchive.InsertCommand.Connection = cnnShopImport
+    dadPickupArchive.InsertCommand.Connection = cnnPickupArchive
     If dadPickupArchive.InsertCommand.Connection.State = ConnectionState.Closed Then
       dadPickupArchive.InsertCommand.Connection.Open()
     End If
     Dim strDriverMessage As String
-      Dim strRouteName As String
+      Dim strDriverName As String
       Dim strCustomerName As String
       Dim strComment As String
       Dim strNotes As String
@@ -51,9 +51,9 @@ Partial Public Class mainwindow
       For x = 0 To dstCurrentDayPickupsDisplay.Tables(0).Rows.Count - 1
         ' Null text columns become "" so that each parameter carries a string rather than DBNull.
         If IsDBNull(dstCurrentDayPickupsDisplay.Tables(0).Rows(x).Item("CDPDriverName")) Then
-          strRouteName = ""
+          strDriverName = ""
         Else
-          strRouteName = dstCurrentDayPickupsDisplay.Tables(0).Rows(x).Item("CDPDriverName")
+          strDriverName = dstCurrentDayPickupsDisplay.Tables(0).Rows(x).Item("CDPDriverName")
         End If
         If IsDBNull(dstCurrentDayPickupsDisplay.Tables(0).Rows(x).Item("CDPDriverMessage")) Then
           strDriverMessage = ""
@@ -107,7 +107,7 @@ Partial Public Class mainwindow
         strSQLInsert = strSQLInsert & "?, "
         dadPickupArchive.InsertCommand.Parameters.Add(New OdbcParameter("PACustomerID", dstCurrentDayPickupsDisplay.Tables(0).Rows(x).Item("CDPCustomerID").ToString))
         strSQLInsert = strSQLInsert & "?, "
-        dadPickupArchive.InsertCommand.Parameters.Add(New OdbcParameter("PADriverName", strRouteName))
+        dadPickupArchive.InsertCommand.Parameters.Add(New OdbcParameter("PADriverName", strDriverName))
         strSQLInsert = strSQLInsert & "?, "
         dadPickupArchive.InsertCommand.Parameters.Add(New OdbcParameter("PADriverMessage", strDriverMessage))
         strSQLInsert = strSQLInsert & "?, "
@@ -144,8 +144,8 @@ Partial Public Class mainwindow
 
     strPath = Nothing
     strSQL = Nothing
-    cnnShopImport.Dispose()
-    cnnShopImport = Nothing
+    cnnPickupArchive.Dispose()
+    cnnPickupArchive = Nothing
     dadPickupArchive.Dispose()
     dadPickupArchive = Nothing
     dstPickupArchive.Dispose()

@@ -605,7 +605,7 @@ Partial Public Class mainwindow
         Dim cmdCheckRoutesCommand As New OdbcCommand
         Dim dadCheckRoutes As New OdbcDataAdapter
         Dim dstCheckRoutes As New DataSet("CurrentDayRoutes")
-        Dim ocnLocalCurrentDayRoutinesConnection As New OdbcConnection
+        Dim ocnLocalCurrentDayRoutesConnection As New OdbcConnection
 
         Dim intTop As Integer
         Dim intControl As Integer
@@ -613,7 +613,6 @@ Partial Public Class mainwindow
         Dim intRouteCount As Integer = 0
         Dim intUpdateIndex As Integer = 0
         Dim strSqlText As String
-        Dim strDriverID As String
         Dim strRouteID As String
         Dim strDriverLastName As String
         Dim strDriverMessage As String
@@ -629,12 +628,12 @@ Partial Public Class mainwindow
 
         ' Each call uses its own connection. It stays open from the select through the updates and
         ' is released by Dispose at the end.
-        ocnLocalCurrentDayRoutinesConnection.ConnectionString = strLocalConnection
+        ocnLocalCurrentDayRoutesConnection.ConnectionString = strLocalConnection
         dadCheckRoutes.SelectCommand = cmdCheckRoutesCommand
         dadCheckRoutes.SelectCommand.CommandText = strSqlText
         ' Same station filter as CheckPickups: rows written by this station are left alone.
         dadCheckRoutes.SelectCommand.Parameters.AddWithValue("@CDRStation", If(strHostname, ""))
-        dadCheckRoutes.SelectCommand.Connection = ocnLocalCurrentDayRoutinesConnection
+        dadCheckRoutes.SelectCommand.Connection = ocnLocalCurrentDayRoutesConnection
         If dadCheckRoutes.SelectCommand.Connection.State <> ConnectionState.Open Then
             dadCheckRoutes.SelectCommand.Connection.Open()
         End If
@@ -642,7 +641,7 @@ Partial Public Class mainwindow
             dadCheckRoutes.Fill(dstCheckRoutes, "CurrentDayRoutes")
         Catch ex As Exception
             MessageBox.Show("CheckRoutes() fill dstRouteCount Catch-22 dbg" & vbCrLf & "MSG: " & ex.Message)
-            ocnLocalCurrentDayRoutinesConnection.Dispose()
+            ocnLocalCurrentDayRoutesConnection.Dispose()
             Exit Sub
         End Try
         intRouteCount = dstCheckRoutes.Tables(0).Rows.Count
@@ -653,13 +652,11 @@ Partial Public Class mainwindow
         dadCheckRoutes.UpdateCommand = cmdUpdateCurrentDayRoutesCommand
         ' Placeholder text. It is replaced with the UPDATE statement before each execute.
         dadCheckRoutes.UpdateCommand.CommandText = strSqlText
-        dadCheckRoutes.UpdateCommand.Connection = ocnLocalCurrentDayRoutinesConnection
+        dadCheckRoutes.UpdateCommand.Connection = ocnLocalCurrentDayRoutesConnection
 
         For intRow = 0 To dstCheckRoutes.Tables(0).Rows.Count - 1
             intCurrentDayRouteID = dstCheckRoutes.Tables(0).Rows(intRow).Item("CurrentDayRouteID")
             strSyncID = dstCheckRoutes.Tables(0).Rows(intRow).Item("CDRSyncID")
-            ' strDriverID holds CurrentDayRouteID, the key used in the UPDATE's WHERE clause.
-            strDriverID = dstCheckRoutes.Tables(0).Rows(intRow).Item("CurrentDayRouteID")
             strRouteID = dstCheckRoutes.Tables(0).Rows(intRow).Item("CDRRouteID")
             ' CDRDriverLastName is assigned without a NULL test, so that column must hold a value.
             strDriverLastName = dstCheckRoutes.Tables(0).Rows(intRow).Item("CDRDriverLastName")
@@ -690,7 +687,7 @@ Partial Public Class mainwindow
                     strSQLCDRUpdate = "UPDATE CurrentDayRoutes "
                     strSQLCDRUpdate = strSQLCDRUpdate & " SET CDRChecked = 1,"
                     strSQLCDRUpdate = strSQLCDRUpdate & " CDRReceivedTime =  '" & Now & "'"
-                    strSQLCDRUpdate = strSQLCDRUpdate & " WHERE CurrentDayRouteID = " & strDriverID
+                    strSQLCDRUpdate = strSQLCDRUpdate & " WHERE CurrentDayRouteID = " & intCurrentDayRouteID
                     dadCheckRoutes.UpdateCommand.CommandText = strSQLCDRUpdate 'Such as mark it sent
                     If dadCheckRoutes.UpdateCommand.Connection.State <> ConnectionState.Open Then
                         dadCheckRoutes.UpdateCommand.Connection.Open()
@@ -709,8 +706,8 @@ Partial Public Class mainwindow
         dstCheckRoutes = Nothing
         cmdCheckRoutesCommand.Dispose()
         cmdCheckRoutesCommand = Nothing
-        ocnLocalCurrentDayRoutinesConnection.Dispose()
-        ocnLocalCurrentDayRoutinesConnection = Nothing
+        ocnLocalCurrentDayRoutesConnection.Dispose()
+        ocnLocalCurrentDayRoutesConnection = Nothing
         dadCheckRoutes.Dispose()
         dadCheckRoutes = Nothing
 
@@ -721,7 +718,6 @@ Partial Public Class mainwindow
         intRouteCount = 0
         intUpdateIndex = 0
         strSqlText = Nothing
-        strDriverID = Nothing
         strRouteID = Nothing
         strDriverLastName = Nothing
         strDriverMessage = Nothing
