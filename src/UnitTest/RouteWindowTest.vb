@@ -42,7 +42,7 @@ Namespace UnitTest
             mw.hfrmRoute_pnlContainer_DragDrop(Route("02").pnlContainer, Nothing)
             Assert.AreEqual("02|01|0", Pickup("CDPDefaultRouteID, CDPPreviousRouteID, CDPChecked"))
             Assert.AreEqual("", Shown(Route("01")))
-            Assert.AreEqual("Beta Ltd;Acme Corp;", Shown(Route("02")))
+            Assert.AreEqual("Acme Corp;Beta Ltd;", Shown(Route("02")))
         End Sub
 
         <Test()> Public Sub TestComment()

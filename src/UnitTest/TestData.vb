@@ -95,13 +95,18 @@ Namespace UnitTest
             Return Nothing
         End Function
 
-        ''' <summary>The pickup rows that a route window shows, as their customer buttons' captions.</summary>
+        ''' <summary>
+        ''' The pickup rows that a route window shows, as their customer buttons' captions in
+        ''' alphabetical order: the window shows them in the order that the database returns them,
+        ''' which GetPickups leaves open.
+        ''' </summary>
         Public Function Shown(ByVal frmRouteWindow As frmRoute) As String
-            Dim strShown As String = ""
-            For intRow As Integer = 0 To frmRouteWindow.pnlContainer.Controls.Count - 1
-                strShown &= PickupControl(frmRouteWindow, intRow, "btnCust").Text & ";"
+            Dim arrShown(frmRouteWindow.pnlContainer.Controls.Count - 1) As String
+            For intRow As Integer = 0 To arrShown.Length - 1
+                arrShown(intRow) = PickupControl(frmRouteWindow, intRow, "btnCust").Text & ";"
             Next
-            Return strShown
+            Array.Sort(arrShown)
+            Return String.Concat(arrShown)
         End Function
 
         ''' <summary>A control of a pickup row of a route window, by the start of its name.</summary>
