@@ -106,7 +106,7 @@ Partial Public Class mainwindow
                 Try
                     daptCurrentDayPickups.InsertCommand.ExecuteNonQuery()
                 Catch ex As Exception
-                    MessageBox.Show("PopulateCurrentDayPickups strSQLPopulateCDPInsert " & Chr(13) & Chr(10) & "Msg: " & Chr(13) & Chr(10) & ex.Message)
+                    MessageBox.Show("PopulateCurrentDayPickups strSQLPopulateCDPInsert " & vbCrLf & "Msg: " & vbCrLf & ex.Message)
                 End Try
                 strSQLInsert = ""
             Next i
@@ -144,7 +144,7 @@ Partial Public Class mainwindow
         Try
             dadCurrentDayPickupsDisplay.DeleteCommand = cmdCurrentDayPickupsDisplayDelete
         Catch ex As Exception
-            MessageBox.Show("EmptyCurrentDayPickups cmdCurrentDayPickupsDisplayDelete " & Chr(13) & Chr(10) & ex.Message)
+            MessageBox.Show("EmptyCurrentDayPickups cmdCurrentDayPickupsDisplayDelete " & vbCrLf & ex.Message)
         End Try
         ' The local data set is cleared before the delete runs, so after a failed delete the
         ' display is empty while the table still holds rows.
@@ -297,8 +297,7 @@ Partial Public Class mainwindow
         strPromptButtons = MsgBoxStyle.YesNo
         strPromptTitle = "End of Day"
         strPromptResult = MsgBox(strPromptText, strPromptButtons, strPromptTitle)
-        ' 6 is MsgBoxResult.Yes.
-        If strPromptResult = 6 AndAlso MoveToArchive() Then
+        If strPromptResult = MsgBoxResult.Yes AndAlso MoveToArchive() Then
             CleanUpData()
             dstCurrentDayRoutesDisplay.Clear()
             dstCurrentDayPickupsDisplay.Clear()
@@ -307,7 +306,7 @@ Partial Public Class mainwindow
         End If
 
         ' Get rid of unsent data, only when the user confirmed.
-        If strPromptResult = 6 And File.Exists(strPathToIniFile & "\unsentdata.txt") Then
+        If strPromptResult = MsgBoxResult.Yes And File.Exists(strPathToIniFile & "\unsentdata.txt") Then
             ' File number 2 is released before the file is deleted.
             FileClose(2)
             File.Delete(strPathToIniFile & "\unsentdata.txt")

@@ -234,12 +234,11 @@ Partial Public Class mainwindow
                 ' Yes, No or Cancel can come back.
                 intYesNo = MsgBox(strMessage, intStyle, strPrompt)
                 Select Case intYesNo
-                    ' MsgBoxResult.Yes and DialogResult.Yes share the same underlying value, so
-                    ' this matches a Yes answer, which leaves the data. Cancel leaves the Select
-                    ' without ending, and the method returns to its caller.
-                    Case Windows.Forms.DialogResult.Yes
+                    ' Yes leaves the data. Cancel leaves the Select without ending, and the
+                    ' method returns to its caller.
+                    Case MsgBoxResult.Yes
                         End  'End Application
-                    Case Windows.Forms.DialogResult.No
+                    Case MsgBoxResult.No
                         ' CleanUpData runs before End, so the current-day tables are emptied
                         ' before the process stops.
                         CleanUpData()
@@ -301,7 +300,7 @@ Partial Public Class mainwindow
         strPrompt = "Empty Archive"
         intYesNo = MsgBox(strMessage, intStyle, strPrompt)
         Select Case intYesNo
-            Case Windows.Forms.DialogResult.Yes
+            Case MsgBoxResult.Yes
                 ' The archive is emptied only on Yes; No leaves it untouched.
                 EmptyArchive()
         End Select
@@ -355,7 +354,7 @@ Partial Public Class mainwindow
         strPrompt = "Empty Archive"
         intYesNo = MsgBox(strMessage, intStyle, strPrompt)
         Select Case intYesNo
-            Case Windows.Forms.DialogResult.Yes
+            Case MsgBoxResult.Yes
                 ' Routes are closed only on Yes.
                 CloseRoutes()
         End Select
@@ -690,7 +689,7 @@ Partial Public Class mainwindow
     ''' close.
     ''' </summary>
     Private Sub mainwindow_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) _
-            Handles Me.CLosing
+            Handles Me.Closing
         'NOT SURE ABOUT CANCELEVENTARGS - BE AWARE
         'CALLS     CleanUpData() with MsgBox; that should be in menu-Exit
         ExitGardadexExpress()

@@ -20,9 +20,8 @@ Partial Public Class mainwindow
 #Region " Route Window Note "
     ' when a key is pressed in a field
     Public Sub txtNote_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-        ' KeyValue 13 is Enter. The flags are cleared before saving so the Leave that follows does
-        ' not prompt again.
-        If e.KeyValue = 13 Then
+        ' The flags are cleared before saving so the Leave that follows does not prompt again.
+        If e.KeyValue = Keys.Enter Then
             sender.BackColor = SystemColors.Control
             blnNoteTextChanged = False
             blnNoteSaved = True
@@ -47,7 +46,7 @@ Partial Public Class mainwindow
         Dim Response As Integer
         ' Prompt only when the text changed since Enter and was not saved with the Enter key.
         If blnNoteTextChanged = True And blnNoteSaved = False Then
-            Message = "You made a change to the comment." + Chr(10) + "Do you want to save it?"   ' Set prompt.
+            Message = "You made a change to the comment." + vbLf + "Do you want to save it?"   ' Set prompt.
             Style = vbYesNo
             Title = "Comment Change"   ' Set title.
             Result = MsgBox(Message, Style, Title)
@@ -80,7 +79,7 @@ Partial Public Class mainwindow
 
     ' when a key is pressed in a field
     Public Sub txtRouteComment_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             blnCommentTextChanged = False
             blnCommentSaved = True
             SaveComment(sender)
@@ -107,7 +106,7 @@ Partial Public Class mainwindow
         Dim Result As MsgBoxResult
         Dim Response As Integer
         If blnCommentTextChanged = True And blnCommentSaved = False Then
-            Message = "You made a change to the comment." + Chr(10) + "Do you want to save it?"   ' Set prompt.
+            Message = "You made a change to the comment." + vbLf + "Do you want to save it?"   ' Set prompt.
             Style = vbYesNo
             Title = "Comment Change"   ' Set title.
             Result = MsgBox(Message, Style, Title)
@@ -134,7 +133,7 @@ Partial Public Class mainwindow
         Dim Result As MsgBoxResult
         Dim Response As Integer
         If blnDriverMessageTextChanged = True And blnDriverMessageSaved = False Then
-            Message = "You made a change to the driver message." + Chr(10) + "Do you want to save it?"   ' Set prompt.
+            Message = "You made a change to the driver message." + vbLf + "Do you want to save it?"   ' Set prompt.
             Style = vbYesNo
             Title = "Comment Change"   ' Set title.
             Result = MsgBox(Message, Style, Title)
@@ -277,7 +276,7 @@ Partial Public Class mainwindow
     Public Sub hfrmRoute_txtDriverMessage_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         blnWindowOpen = True
         sender.backcolor = SystemColors.Window
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             frmDestinationRoute = sender.parent
             ' The flags are set before saving because SaveDriverMessage moves focus and fires
             ' Leave, which checks them.

@@ -354,7 +354,7 @@ Partial Public Class mainwindow
             Catch ex As Exception
                 ' After a failed fill the method still carries on, and PopulateCurrentDayRoutes
                 ' then needs Tables(0) to exist.
-                MessageBox.Show("GetDefaultRoutes FILL dstDefaultRoues from vDefaultRoutes Catch-22 jqd" & ChrW(13) & ChrW(10) & "MSG: " & ChrW(13) & ChrW(10) & ex.Message & ChrW(13) & ChrW(10) & "Stack: " & ChrW(13) & ChrW(10) & ex.StackTrace)
+                MessageBox.Show("GetDefaultRoutes FILL dstDefaultRoues from vDefaultRoutes Catch-22 jqd" & vbCrLf & "MSG: " & vbCrLf & ex.Message & vbCrLf & "Stack: " & vbCrLf & ex.StackTrace)
             End Try
 
             ' Rows are inserted before the window opens, so it shows the populated

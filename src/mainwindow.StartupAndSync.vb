@@ -737,8 +737,8 @@ Partial Public Class mainwindow
         Dim SharedPickupDataIcon As MsgBoxStyle
         Dim SharedPickupDataResponse As MsgBoxResult
         If intCDTCount > 0 Or intCDPCount > 0 Then
-            strMessage = "There is data from a previous session." & Chr(10) & _
-            "Do you want to use it?" & Chr(10) & _
+            strMessage = "There is data from a previous session." & vbLf & _
+            "Do you want to use it?" & vbLf & _
             "Click 'Yes' to use the data, 'No' to delete it."
             SharedPickupDataIcon = vbYesNo
             strTitle = "Previous Data Found"
