@@ -135,9 +135,7 @@ Partial Public Class frmCustomer
 
         Dim strUpdateCustomer As String
         Dim strInsertCustomer As String
-        Dim aCmdSaveCustomer As New OdbcCommand
         Dim aCmdInsertCustomer As OdbcCommand
-        Dim aDptrInsertCustomer As OdbcDataAdapter
 
         Dim strCustomerName As String
         If IsDBNull(txtCustomerName.Text) Then
@@ -267,7 +265,6 @@ Partial Public Class frmCustomer
             strInsertCustomer &= "?, "
             strInsertCustomer &= "?)"
 
-            aDptrInsertCustomer = New OdbcDataAdapter(strInsertCustomer, cnnCustomer)
             aCmdInsertCustomer = New OdbcCommand
             aCmdInsertCustomer.Connection = cnnCustomer
             aCmdInsertCustomer.CommandText = strInsertCustomer
@@ -303,7 +300,6 @@ Partial Public Class frmCustomer
         End If
         strCustomerID = Nothing
 
-        aCmdSaveCustomer = Nothing
 
         strCustomerName = Nothing
         strAddress1 = Nothing
@@ -349,7 +345,6 @@ Partial Public Class frmCustomer
         Dim adptrCustomer As OdbcDataAdapter
         Dim cbuilderCustomer As OdbcCommandBuilder
         Dim dstCustomer As DataSet
-        Dim rowGetRow As DataRow
 
 
         strSelect = "SELECT CUSTOMER.CustomerTableID, CUSTOMER.CustomerID, CUSTOMER.CustomerName, " & _

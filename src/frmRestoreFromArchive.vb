@@ -14,7 +14,6 @@ Public Class frmRestoreFromArchive
 #End Region
 
     Private Sub btnRestore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRestore.Click
-        Dim i As Integer
     End Sub
 
     Private Sub dgArchiveContents_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgArchiveContents.Click

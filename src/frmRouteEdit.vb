@@ -59,11 +59,9 @@ Public Class frmRouteEdit
     End Sub
 
     Public Sub SaveRoute()
-        Dim SQL As String
         Dim dsNewRow As DataRow
         Dim objBuilder As OdbcCommandBuilder
         Dim strMessage As String
-        Dim objException As Exception
 
         ' The builder supplies the UPDATE command that the designer adapter lacks.
         objBuilder = New OdbcCommandBuilder(daptRoutes_frmRouteEdit)
@@ -73,7 +71,6 @@ Public Class frmRouteEdit
 
         'insert or update
         If strRouteID <> "" Then
-            SQL = "update Route2 set "
 
 
 
@@ -83,16 +80,12 @@ Public Class frmRouteEdit
             dsNewRow.BeginEdit()
 
             dsNewRow.Item("RouteID") = txtRouteID.Text
-            SQL = SQL & "RouteID = '" & txtRouteID.Text & "', "
 
             dsNewRow.Item("RouteName") = txtRouteName.Text
-            SQL = SQL & "RouteName = '" & txtRouteName.Text & "', "
 
             dsNewRow.Item("DefaultDriverID") = cboDefaultDriver.SelectedValue
-            SQL = SQL & "DefaultDriverID = '" & cboDefaultDriver.SelectedValue & "', "
 
             dsNewRow.Item("DriverMessage") = strMessage
-            SQL = SQL & "DriverMessage = '" & strMessage & "'"
 
             dsNewRow.EndEdit()
 
@@ -105,7 +98,6 @@ Public Class frmRouteEdit
                 Exit Sub
             End Try
 
-            SQL = Nothing
         Else
             ' The + binds before &, so host "D1" with counter 41 gives "D1-Rte42"; the counter is
             ' only read.
@@ -147,7 +139,6 @@ Public Class frmRouteEdit
 
     Private Sub AddToScreenPositions(ByVal RouteID As String)
         Dim dsTemp As System.Data.DataSet
-        Dim iRowsAffected As Integer
         Dim i As Integer
         Dim rowi As DataRow
         Dim daptTemp As OdbcDataAdapter
@@ -159,7 +150,7 @@ Public Class frmRouteEdit
         objBuilder = New OdbcCommandBuilder(daptTemp)
 
         dsTemp = New DataSet("ScreenPositions")
-        iRowsAffected = daptTemp.Fill(dsTemp, "ScreenPositions")
+        daptTemp.Fill(dsTemp, "ScreenPositions")
 
         'please note : FillSchema is a must to populate MissingSchema
         'please make sure that columnname is specified in select statement

@@ -19,14 +19,10 @@ Partial Public Class mainwindow
         'Only do this if blnCDPPopulated is false
         If blnCDPPopulated = False Then
             Dim cmdinsert As Odbc.OdbcCommand
-            Dim q As New System.Windows.Forms.Form
             Dim dsGetPickups As New DataSet
             Dim strSQLInsert As String
-            Dim i, j As Integer
-            Dim intRowCount, intColumnCount, intColumn As Integer
-            Dim columnname As String
+            Dim i As Integer
             Dim strCDPSyncID As String
-            Dim strCDPPickupDate As String
             Dim strCDPDriver As String
             Dim strCDPRoute As String
             Dim strCDPCustomerName As String
@@ -115,14 +111,7 @@ Partial Public Class mainwindow
             blnCDPPopulated = True
             AllowRefresh = True
 
-            intRowCount = Nothing
-            intColumnCount = Nothing
             i = Nothing
-            intColumn = Nothing
-            j = Nothing
-            strCDPPickupDate = Nothing
-            q = Nothing
-            columnname = Nothing
             dsGetPickups.Dispose()
             dsGetPickups = Nothing
             cmdinsert.Dispose()
@@ -288,7 +277,6 @@ Partial Public Class mainwindow
     ''' archive leaves them in place.
     ''' </summary>
     Public Sub EndOfDay()
-        Dim intRoute As Integer
         Dim strPromptText As String
         Dim strPromptButtons As MsgBoxStyle
         Dim strPromptTitle As String
@@ -316,7 +304,6 @@ Partial Public Class mainwindow
         strPromptButtons = Nothing
         strPromptTitle = Nothing
         strPromptResult = Nothing
-        intRoute = Nothing
     End Sub
 
     Public Sub mnuEndOfDay_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEndOfDay.Click
@@ -512,7 +499,6 @@ Partial Public Class mainwindow
     End Sub
 
     Public Sub GetCustomerList()
-        Dim i As Integer
         Try
             lstCustomers.DataSource = dstGetCustomerList.Tables(0)
             lstCustomers.DisplayMember = dstGetCustomerList.Tables(0).Columns("CustomerNameAndCity").ToString
@@ -590,7 +576,6 @@ Partial Public Class mainwindow
         Dim strCustomerID As String
         Dim strCustomerIDTest As String
         Dim i As Integer = 0
-        Dim strCustomerName As String
 
         'This gets rid of the spaces behind the customer id in the database. If there is a name for the client at the end
         ' of the customerID then this should be changed
@@ -618,7 +603,6 @@ Partial Public Class mainwindow
         strCustomerID = Nothing
         strCustomerIDTest = Nothing
         i = Nothing
-        strCustomerName = Nothing
         Return lblCustomerName.Text & " @ " & lblCustomerCity.Text
     End Function
 

@@ -646,7 +646,7 @@ Partial Public Class mainwindow
         'captures mouse clicks on Save button
         Dim I As Integer = 0
         ' A return of -1 means SaveCustomer rejected the input; any other value counts as saved.
-        I = CType(SaveCustomer(), Integer)
+        I = SaveCustomer()
         'I = -1 will be returned IF a save failed due to input errors
         'it displays its own messageboxes
         If I <> -1 Then

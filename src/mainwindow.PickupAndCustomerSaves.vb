@@ -8,7 +8,6 @@ Partial Public Class mainwindow
 #End Region
 
     Public Sub ChangePickup()
-        Dim intPickupIndex As Integer
         Dim strCurrentDayPickupID As String
         Dim strSQLread As String
         ' Pickup controls carry the CurrentDayPickupID after the first underscore. Example:
@@ -54,7 +53,6 @@ Partial Public Class mainwindow
         ShowPickups(frmSourceRoute.Text.Substring(0, 2), frmSourceRoute)
         txtCustomerID.Focus()
 
-        intPickupIndex = 0
         spotSource = 0
         strCurrentDayPickupID = Nothing
         strSQLread = Nothing
@@ -252,7 +250,6 @@ Partial Public Class mainwindow
         Dim cmdSelect, cmdWork As OdbcCommand
         Dim dtrWork As DataRow
         Dim strUpdateSQL As String
-        Dim intSpot As Integer
         ' The name suffix is converted to Integer implicitly. A non-numeric suffix throws
         ' InvalidCastException here.
         Dim prdPickupIDInt As Integer = prdPickupIDStr
@@ -341,7 +338,6 @@ Partial Public Class mainwindow
         Comment.backcolor = SystemColors.Control
         txtCustomerID.Focus()
 
-        intSpot = 0
         spotComment = 0
         prdPickupIDStr = Nothing
         prdPickupIDInt = 0
@@ -355,7 +351,6 @@ Partial Public Class mainwindow
         Dim prdPickupIDStr As String = Notes.name.substring(spotNotes)
         Dim strNotes As String
         Dim prdPickupIDInt As Integer = prdPickupIDStr
-        Dim intSpot As Integer
         Dim strSQL As String
         Dim cmdWork As OdbcCommand
         Dim dtrWork As DataRow
@@ -407,7 +402,6 @@ Partial Public Class mainwindow
 
         txtCustomerID.Focus()
 
-        intSpot = 0
         spotNotes = 0
         prdPickupIDStr = Nothing
         prdPickupIDInt = 0

@@ -231,9 +231,7 @@ Partial Public Class mainwindow
         Dim cmd As OdbcCommand
         Dim drCurrentDayPickup As DataRow
         Dim ex As Exception
-        Dim strSQL As String
         Dim strUPDATE As String
-        Dim intCDPID As Integer
 
         AllowRefresh = False
         ' find out which form we are talking about here
@@ -289,9 +287,7 @@ Partial Public Class mainwindow
 
         AllowRefresh = True
         ' reset FOR counters
-        intCDPID = 0
         AtIndex = 0
-        strSQL = Nothing
         intAtIndex = 0
         strAtIndex = Nothing
         cmd.Dispose()
@@ -306,7 +302,6 @@ Partial Public Class mainwindow
         Dim da As OdbcDataAdapter
         Dim ds As DataSet
         Dim ex As Exception
-        Dim i As Integer
         Dim intCDPID As Integer
         Dim strSyncID As String
         Dim strSQL As String
@@ -367,8 +362,6 @@ Partial Public Class mainwindow
         ' CDPStation – String
         ' CDPSyncID - String
         ' CDPChecked - Bool
-        strSQL = "update CurrentDayPickups set CDPDeleted = 1, CDPStation = '" + strHostname & _
-            "', CDPChecked = 0 where CurrentDayPickupID = " & intCDPID & ""
 
         ' ShowPickups reads dstCurrentDayPickupsDisplay, so the data must be reloaded first
         ' for the change to appear.
@@ -378,7 +371,6 @@ Partial Public Class mainwindow
         ShowPickups(frmDestinationRoute.Text.Substring(0, 2), frmDestinationRoute)
 
         ' reset FOR counters
-        i = 0
         intCDPID = 0
         strSQL = Nothing
         cmd.Dispose()
@@ -388,7 +380,6 @@ Partial Public Class mainwindow
     Sub AddPickup()
         Dim cmdInsertPickup As OdbcCommand
         Dim i As Integer
-        Dim intCDPID As Integer
         Dim ex As Exception
         Dim strSyncID As String
         Dim strSQL As String
@@ -396,7 +387,6 @@ Partial Public Class mainwindow
 
         cmdInsertPickup = New OdbcCommand()
 
-        Dim strReplacedComment As String
         Dim strCustomerName As String
         ' read the customer name and comment
         If IsDBNull(lblCustomerName.Text) Then
@@ -458,7 +448,7 @@ Partial Public Class mainwindow
             If txtDefaultRouteID.Text = Me.MdiChildren(i).Text.Substring(0, 2) Then
                 Try
                     ' Get us a frmDestinationRoute reference
-                    frmDestinationRoute = CType(Me.MdiChildren(i), System.Windows.Forms.Form)
+                    frmDestinationRoute = Me.MdiChildren(i)
                 Catch ex
                     MessageBox.Show("AddPickup set frmDestinationRoute Catch-22 telveria")
                 End Try
@@ -494,13 +484,6 @@ Partial Public Class mainwindow
             Exit Sub
         End Try
 
-        strSQL = ""
-        strSQL = "insert into CurrentDayPickups (CDPSyncID, CDPCustomerName, CDPCustomerID, " + _
-        "CDPComment, CDPPickupDate, CDPDefaultRouteID, CDPDispatched, CDPStation, CDPChecked) "
-        strSQL &= "values ('" & strSyncID & "', '" & strCustomerName & "', '" & txtCustomerID.Text & _
-            "', '" & strCustomerComment & "', #" & CStr(Today) & "#, '" & txtDefaultRouteID.Text & _
-            "', " & CStr(0) & ", '" & strHostname & "', " & CStr(0) & ")"
-
         GetPickups()
         If frmDestinationRoute IsNot Nothing Then ShowPickups(frmDestinationRoute.Text.Substring(0, 2), frmDestinationRoute)
 
@@ -513,8 +496,6 @@ Partial Public Class mainwindow
 
         ' RESET FOR COUNTERS
         i = 0
-        strReplacedComment = Nothing
-        intCDPID = 0
         strSQL = Nothing
         cmdInsertPickup.Dispose()
         cmdInsertPickup = Nothing

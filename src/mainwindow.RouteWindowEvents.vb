@@ -43,7 +43,6 @@ Partial Public Class mainwindow
         Dim Message, Title As String
         Dim Style As MsgBoxStyle
         Dim Result As MsgBoxResult
-        Dim Response As Integer
         ' Prompt only when the text changed since Enter and was not saved with the Enter key.
         If blnNoteTextChanged = True And blnNoteSaved = False Then
             Message = "You made a change to the comment." + vbLf + "Do you want to save it?"   ' Set prompt.
@@ -64,7 +63,6 @@ Partial Public Class mainwindow
         Style = Nothing
         Title = Nothing
         Result = Nothing
-        Response = Nothing
     End Sub
 
     ' when a field is entered
@@ -104,7 +102,6 @@ Partial Public Class mainwindow
         Dim Message, Title As String
         Dim Style As MsgBoxStyle
         Dim Result As MsgBoxResult
-        Dim Response As Integer
         If blnCommentTextChanged = True And blnCommentSaved = False Then
             Message = "You made a change to the comment." + vbLf + "Do you want to save it?"   ' Set prompt.
             Style = vbYesNo
@@ -124,14 +121,12 @@ Partial Public Class mainwindow
         Style = Nothing
         Title = Nothing
         Result = Nothing
-        Response = Nothing
     End Sub
 
     Public Sub hfrmRoute_txtDriverMessage_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim Message, Title As String
         Dim Style As MsgBoxStyle
         Dim Result As MsgBoxResult
-        Dim Response As Integer
         If blnDriverMessageTextChanged = True And blnDriverMessageSaved = False Then
             Message = "You made a change to the driver message." + vbLf + "Do you want to save it?"   ' Set prompt.
             Style = vbYesNo
@@ -149,7 +144,6 @@ Partial Public Class mainwindow
         Style = Nothing
         Title = Nothing
         Result = Nothing
-        Response = Nothing
         sender.backcolor = SystemColors.Control
     End Sub
 
@@ -157,7 +151,6 @@ Partial Public Class mainwindow
         Dim odcDriverMessageID As OdbcCommand
         Dim dadDriverMessageID As OdbcDataAdapter
         Dim dstDriverMessageID As DataSet
-        Dim intIndex As Integer
         Dim intIndexOf As Integer
         Dim intCurrentDayRouteID As Integer
         Dim strCurrentDayRouteID As String
@@ -226,7 +219,6 @@ Partial Public Class mainwindow
         strUpdateSQL = strUpdateSQL + " where CurrentDayRouteID = " & intCurrentDayRouteID
 
         Dim odcCurrentDayRoutesDisplay As New OdbcCommand
-        Dim dadDriverMessageUpdate As New OdbcDataAdapter
 
         odcCurrentDayRoutesDisplay.Connection = OdbcConnection1
         odcCurrentDayRoutesDisplay.CommandText = strUpdateSQL
@@ -262,15 +254,12 @@ Partial Public Class mainwindow
         ' message saved, so no second prompt appears.
         txtCustomerID.Focus()
 
-        intIndex = Nothing
         intIndexOf = Nothing
         strCurrentDayRouteID = Nothing
         intCurrentDayRouteID = Nothing
         strUpdateSQL = Nothing
         odcCurrentDayRoutesDisplay.Dispose()
         odcCurrentDayRoutesDisplay = Nothing
-        dadDriverMessageUpdate.Dispose()
-        dadDriverMessageUpdate = Nothing
     End Sub
 
     Public Sub hfrmRoute_txtDriverMessage_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)

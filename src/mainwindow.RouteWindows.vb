@@ -21,7 +21,6 @@ Partial Public Class mainwindow
     Dim dadPickupArchive As OdbcDataAdapter
     Dim dstPickupArchive As DataSet
     Dim OdbcCmd As OdbcCommand
-    Dim row As DataRow
     Dim x As Integer
 
     strSQL = "select * from PickupArchive"
@@ -151,7 +150,6 @@ Partial Public Class mainwindow
     dstPickupArchive.Dispose()
     dstPickupArchive = Nothing
     x = Nothing
-    row = Nothing
     OdbcCmd.Dispose()
     OdbcCmd = Nothing
     strSQLInsert = Nothing
@@ -271,9 +269,7 @@ Partial Public Class mainwindow
     Dim strDriverMessage As String
     Dim strSQL As String
     Dim strScreenPosition As String
-    Dim i As Integer
     Dim j As Integer
-    Dim k As Integer
     Dim Left As Integer
     Dim Top As Integer
     Dim Height As Integer
@@ -420,8 +416,6 @@ Partial Public Class mainwindow
     dadCurrentDayRoutesDisplay.SelectCommand.Connection.Close()
     cnnScreenPositionOS.Dispose()
     j = Nothing
-    k = Nothing
-    i = Nothing
     strScreenPosition = Nothing
     strDriverMessage = Nothing
     Left = Nothing
@@ -437,12 +431,8 @@ Partial Public Class mainwindow
   Public Sub GetPickups()
     Dim cmdCommandPickups As OdbcCommand
     Dim cnnCommandPickups As OdbcConnection
-    Dim cmdSelect As New OdbcCommand
     Dim dadCurrentDayPickups As New OdbcDataAdapter
     Dim strSQL As String
-    Dim i As Int32
-    Dim j As Integer
-    Dim k As Integer
 
     strSQL = "SELECT "
     strSQL += "CurrentDayPickupID, "
@@ -493,9 +483,6 @@ Partial Public Class mainwindow
 
     intPickupCount = dstCurrentDayPickupsDisplay.Tables(0).Rows.Count
 
-    i = Nothing ' For Release mode only
-    j = Nothing ' For Release mode only
-    k = Nothing ' For Release mode only
 
     dadCurrentDayPickups.Dispose()
     ' Disposing closes the connection also when the fill failed.

@@ -332,7 +332,6 @@ Partial Public Class mainwindow
         If intCDRCountFromClient = 0 Then
             Dim cmdNew As New OdbcCommand
             Dim strSQL As String
-            Dim i As Int32
 
             strSQL = "SELECT * FROM vDefaultRoutes"
 
@@ -420,22 +419,16 @@ Partial Public Class mainwindow
     Public Sub hfrmDefaultRoutes_Closed(ByVal sender As Object, ByVal e As System.EventArgs)
         'SM Variables
 
-        Dim cmdNew As OdbcCommand
-        Dim ctlMdiChild As Control
         Dim i As Int32
-        Dim intUpperbound As Int32
-        Dim intUpperBound2 As Int32
         Dim j As Int32
         Dim arrUpdatedDriverIDs() As Object
         Dim arrUpdatedDriverNames() As Object
         Dim arrUpdatedRouteIDs() As Object
         Dim strSQL As String
-        Dim strTextBoxName As String
 
         blnWindowOpen = False
         'enable/disable the menu items
         '-----------------------------
-        strTextBoxName = ""
         Me.mnuDefaultRoutes.Enabled = False
         Me.mnuEditRoutes.Enabled = True
 
@@ -524,10 +517,8 @@ Partial Public Class mainwindow
         arrUpdatedRouteIDs = Nothing
         arrUpdatedDriverNames = Nothing
         arrUpdatedDriverIDs = Nothing
-        strTextBoxName = Nothing
         i = Nothing
         j = Nothing
-        intUpperbound = Nothing
     End Sub
 
     ''' <summary>
@@ -538,9 +529,6 @@ Partial Public Class mainwindow
         Dim cmdEmpty As OdbcCommand
         Dim cnnEmpty As OdbcConnection
         Dim dadEmptyArchive As OdbcDataAdapter
-        Dim drEmpty As DataRow
-        Dim dstEmptyArchive As DataSet
-        Dim iCount As Int32
         Dim strSELECTSQL As String
         Dim strSQL As String
 
@@ -551,7 +539,6 @@ Partial Public Class mainwindow
         cnnEmpty = New OdbcConnection(strLocalConnection)
         dadEmptyArchive = New OdbcDataAdapter(strSELECTSQL, cnnEmpty)
         cmdEmpty = New OdbcCommand
-        dstEmptyArchive = New DataSet("PickupArchive")
 
         'open the database
         If dadEmptyArchive.SelectCommand.Connection.State = ConnectionState.Closed Then
@@ -586,10 +573,6 @@ Partial Public Class mainwindow
         dadEmptyArchive = Nothing
         cmdEmpty.Dispose()
         cmdEmpty = Nothing
-        dstEmptyArchive.Dispose()
-        dstEmptyArchive = Nothing
-        iCount = Nothing
-        drEmpty = Nothing
     End Sub
     ''' <summary>
     ''' Runs sp_movetoarchive on OdbcConnection1. A failure is shown and returns False.
@@ -597,7 +580,6 @@ Partial Public Class mainwindow
     Public Function MoveToArchive() As Boolean
 
         Dim cmdSelect As New OdbcCommand
-        Dim strSQL As String
 
         cmdSelect.Connection = OdbcConnection1
         cmdSelect.CommandType = CommandType.StoredProcedure
@@ -607,7 +589,6 @@ Partial Public Class mainwindow
             cmdSelect.Connection.Open()
         End If
 
-        strSQL = "Execute sp_movetoarchive"
         Try
             cmdSelect.ExecuteNonQuery()
         Catch ex As Exception
@@ -628,16 +609,9 @@ Partial Public Class mainwindow
         Dim cmdInsert As OdbcCommand
         Dim cmdDisplaySelect As OdbcCommand
         Dim dadMoveToArchive As New OdbcDataAdapter
-        Dim drNextRouteToArchive As DataRow
-        Dim dstCDRArchive As New DataSet
         Dim iCount As Int32
-        Dim strARDate As String
-        Dim strARDefaultDriverID As String
         Dim strARDriverLastName As String
         Dim strARDriverMessage As String
-        Dim strARRouteID As String
-        Dim strARRouteName As String
-        Dim strARStation As String
         Dim strSELECTSQL As String
 
         cmdSelect = New OdbcCommand
@@ -728,11 +702,8 @@ Partial Public Class mainwindow
         dadMoveToArchive.Dispose()
         dadMoveToArchive = Nothing
 
-        dstCDRArchive.Dispose()
-        dstCDRArchive = Nothing
         iCount = Nothing
 
-        drNextRouteToArchive = Nothing
 
 
         cmdSelect.Dispose()

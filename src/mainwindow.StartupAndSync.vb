@@ -90,7 +90,6 @@ Partial Public Class mainwindow
             System.IO.Path.GetFileNameWithoutExtension( _
                 moduleName)
 
-        Dim instanceCount As Integer = 0
         ' Loop through the running processes in with the same name 
         For Each runningProcess In Process.GetProcessesByName( _
             moduleToMonitor)
@@ -246,7 +245,6 @@ Partial Public Class mainwindow
 
     ' ONTIMER
     Public Sub OnTimer(ByVal source As Object, ByVal e As System.Timers.ElapsedEventArgs)
-        Dim dblTime1 As Double = DateAndTime.Timer
         ' Static, so a skipped tick shows the count of the last tick that ran.
         Static intHowManyPickupsToday As Int16
         ' A tick does work only when refresh is allowed, no earlier tick is still busy, and
@@ -305,7 +303,6 @@ Partial Public Class mainwindow
             blnTimerRunning = False
         End If
 
-        Dim dblTime2 As Double = DateAndTime.Timer - dblTime1
     End Sub
     ' END OF TIMER STUFF
 
@@ -326,7 +323,6 @@ Partial Public Class mainwindow
     ' ONTIMER
     Public Sub OnSystemMessagesTimer(ByVal source As Object, ByVal e As System.Timers.ElapsedEventArgs)
 
-        Dim dblTime1 As Double = DateAndTime.Timer
         CheckSystemMessages()
     End Sub
     ' END OF TIMER STUFF
@@ -413,7 +409,6 @@ Partial Public Class mainwindow
         Dim intCurrentDayPickupID As Integer
         Dim strCDPSyncID As String
         Dim strCDPDefaultRoute As String
-        Dim strCDPPreviousRoute As String
         Dim intNthRow As Integer
         Dim intNthControl As Integer
         Dim dadPickupCount As New OdbcDataAdapter
@@ -425,10 +420,8 @@ Partial Public Class mainwindow
         Dim strDestinationRouteControl As String
 
         Dim dstPickupCount As New DataSet
-        Dim intPickupCount As Integer = 0
         Dim intUpdateIndex As Integer = 0
         Dim intPickupsCount As Integer
-        Dim strCurrentDayPickupID As String
 
         strSQLPickupCount = "SELECT CurrentDayPickupID, CDPDefaultRouteID, "
         strSQLPickupCount = strSQLPickupCount & "CDPPreviousRouteID, CDPStation, "
@@ -584,7 +577,6 @@ Partial Public Class mainwindow
             dadPickupCount = Nothing
             intNthRow = 0
             intNthControl = 0
-            intPickupCount = 0
             intPickupsCount = 0
 
             strSQLPickupCount = Nothing
@@ -595,8 +587,6 @@ Partial Public Class mainwindow
             strCDPSyncID = Nothing
             strCDPDefaultRoute = Nothing
             strCDPSyncID = Nothing
-            strCDPPreviousRoute = Nothing
-            strCurrentDayPickupID = Nothing
 
         End With
     End Sub
@@ -607,11 +597,8 @@ Partial Public Class mainwindow
         Dim dstCheckRoutes As New DataSet("CurrentDayRoutes")
         Dim ocnLocalCurrentDayRoutesConnection As New OdbcConnection
 
-        Dim intTop As Integer
         Dim intControl As Integer
         Dim intRow As Integer
-        Dim intRouteCount As Integer = 0
-        Dim intUpdateIndex As Integer = 0
         Dim strSqlText As String
         Dim strRouteID As String
         Dim strDriverLastName As String
@@ -644,7 +631,6 @@ Partial Public Class mainwindow
             ocnLocalCurrentDayRoutesConnection.Dispose()
             Exit Sub
         End Try
-        intRouteCount = dstCheckRoutes.Tables(0).Rows.Count
 
         ' ============================================
         Dim cmdUpdateCurrentDayRoutesCommand As New OdbcCommand
@@ -714,9 +700,6 @@ Partial Public Class mainwindow
 
         intRow = 0
         intControl = 0
-        intTop = 0
-        intRouteCount = 0
-        intUpdateIndex = 0
         strSqlText = Nothing
         strRouteID = Nothing
         strDriverLastName = Nothing
