@@ -338,9 +338,9 @@ Partial Public Class mainwindow
 #End Region
 
     ''' <summary>
-    ''' Loads the customer list over OdbcConnection2 and closes that connection after the fill. A
-    ''' failed fill is shown and leaves the list and counts as they were; otherwise both counts
-    ''' start equal to the number of rows loaded.
+    ''' Loads the customer list over OdbcConnection2 and closes that connection after the fill. The
+    ''' list is cleared before the fill, so a failed fill is shown and leaves the list empty and the
+    ''' counts as they were; otherwise both counts start equal to the number of rows loaded.
     ''' </summary>
     Public Sub GetCustomers()
         Dim strselect As String

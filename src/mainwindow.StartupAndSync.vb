@@ -440,9 +440,10 @@ Partial Public Class mainwindow
             ' or NULL are left out.
             .SelectCommand.Parameters.AddWithValue("@CDPStation", If(strHostname, ""))
 
-            ' Shares OdbcConnection2. Closing it first makes the Open below start from a known
-            ' closed state.
-            .SelectCommand.Connection = OdbcConnection2
+            ' Each call uses its own connection, as CheckRoutes and CheckCustomers do, so a fill
+            ' over OdbcConnection2 on the window's thread is not cut.
+            ocnPickupCount.ConnectionString = strLocalConnection
+            .SelectCommand.Connection = ocnPickupCount
             If .SelectCommand.Connection.State = ConnectionState.Open Then
                 .SelectCommand.Connection.Close()
             End If
@@ -471,7 +472,7 @@ Partial Public Class mainwindow
             Dim cmdUpdatePickupCommand As New OdbcCommand
 
             .UpdateCommand = cmdUpdatePickupCommand
-            .UpdateCommand.Connection = OdbcConnection2
+            .UpdateCommand.Connection = ocnPickupCount
 
             'GET PICKUPS AND ADD TO FORM CONTROL
             ' =================================================================

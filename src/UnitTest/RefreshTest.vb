@@ -43,7 +43,11 @@ Namespace UnitTest
 
         mainwindow.strHostname = "TestB"
         Assert.IsFalse(chkB.Checked)
+        ' As during a customer-list fill on the window's thread: the timer's check leaves that
+        ' connection open.
+        If mwb.OdbcConnection2.State <> ConnectionState.Open Then mwb.OdbcConnection2.Open()
         mwb.CheckPickups()
+        Assert.AreEqual(ConnectionState.Open, mwb.OdbcConnection2.State)
         Assert.IsTrue((mainwindow.dstCurrentDayPickupsDisplay.Tables(0).Select("CDPCustomerID = 'ACME'")(0)("CDPDispatched") > 0), "Dispatched set to true")
         Assert.IsTrue(CType(PickupControl(Child(Of frmRoute)(mwb, "01"), 0, "chkD_"), CheckBox).Checked)
         Assert.AreEqual(txtComment.Text, PickupControl(Child(Of frmRoute)(mwb, "02"), 0, "txtComm_").Text)
