@@ -444,10 +444,6 @@ Partial Public Class mainwindow
             ' over OdbcConnection2 on the window's thread is not cut.
             ocnPickupCount.ConnectionString = strLocalConnection
             .SelectCommand.Connection = ocnPickupCount
-            If .SelectCommand.Connection.State = ConnectionState.Open Then
-                .SelectCommand.Connection.Close()
-            End If
-
             .SelectCommand.Connection.Open()
 
             Try
